@@ -20,6 +20,15 @@ Public Class FindReplaceDialog
     Dim _searchText As String
     Dim _findOptions As RichTextBoxFinds
 
+    Public Sub New(ByVal main As RibbonForm)
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+        _main = main
+        ' Load and Shown put the dialog here: 10 pixels past the main window's right edge, level
+        ' with its top, where CheckLocation also moves it.
+        _startLocation = New Point(_main.Location.X + _main.Width + 10, _main.Location.Y)
+    End Sub
+
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.DialogResult = DialogResult.Cancel
         Me.Close()

@@ -1,10 +1,6 @@
 Partial Public Class RibbonForm
     Inherits System.Windows.Forms.Form
 
-    Protected WithEvents NodeMenu As System.Windows.Forms.ContextMenu
-    Protected WithEvents GroupMenu As System.Windows.Forms.ContextMenu
-    Protected WithEvents NavigatorMenu As System.Windows.Forms.ContextMenu
-    Protected WithEvents ContentBoxMenu As System.Windows.Forms.ContextMenu
     Protected WithEvents SpellChecker As NetSpell.SpellChecker.Spelling
     Protected WithEvents Dictionary As NetSpell.SpellChecker.Dictionary.WordDictionary
 
@@ -112,6 +108,7 @@ Partial Public Class RibbonForm
             My.Settings.MainFormNavTheme = _navTheme
             My.Settings.IncludeHeaders = _includeHeaders
             My.Settings.TextSpacing = _textIndent
+            My.Settings.Save()
 
             Application.Exit()
         Catch ex As Exception

@@ -38,7 +38,7 @@ Partial Public Class RibbonForm
     ''' Holds the last search string. When it is non-empty, Replace starts by selecting its next
     ''' match.
     ''' </summary>
-    Private SearchText As String = ""
+    Friend SearchText As String = ""
 #End Region
 
     ' initialize the licensing key and initialize control
@@ -583,7 +583,7 @@ Partial Public Class RibbonForm
                 Return
             End If
             fileName = TryCast(_mruManager.MruList(e.Index), String)
-            LoadProjectData(FileAction.Open, fileName)
+            LoadProjectData(FileAction.None, fileName)
         Catch
             ' Any failure while opening drops that entry from the list and saves the list. If the
             ' lookup itself fails, fileName is still empty when Remove runs.

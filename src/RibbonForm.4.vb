@@ -33,7 +33,7 @@ Partial Public Class RibbonForm
     ''' </summary>
     Private Sub ConfigureContentBox()
         Me.ContentBox.Anchor = (System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right)
-        Me.ContentBox.Size = New System.Drawing.Size(Me.SplitContainer1.Panel2.Width - 2, Me.SplitContainer1.Panel2.Height - 2)
+        Me.ContentBox.Size = New System.Drawing.Size(Me.SplitContainer1.Panel2.ClientSize.Width - 2, Me.SplitContainer1.Panel2.ClientSize.Height - 2)
         Me.ContentBox.ContextMenu = Me.ContentBoxMenu
         ' Lets the Tab key insert a tab into the text instead of moving focus to the next control.
         Me.ContentBox.AcceptsTab = True
@@ -56,7 +56,7 @@ Partial Public Class RibbonForm
         ' The height leaves 30 pixels free at the bottom of the left panel, and the width leaves
         ' two. For a 200 x 500 panel the navigator is 198 x 470, and the anchor keeps both margins
         ' when the splitter or form is resized.
-        Me.Navigator1.Size = New System.Drawing.Size(Me.SplitContainer1.Panel1.Width - 2, Me.SplitContainer1.Panel1.Height - 30)
+        Me.Navigator1.Size = New System.Drawing.Size(Me.SplitContainer1.Panel1.ClientSize.Width - 2, Me.SplitContainer1.Panel1.ClientSize.Height - 30)
         Me.Navigator1.ContextMenu = Me.NavigatorMenu
         Me.Navigator1.TabIndex = 0
         Me.ApplyNavigatorStyle(NavStyle.Default)

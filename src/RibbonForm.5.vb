@@ -606,7 +606,12 @@ Partial Public Class RibbonForm
         Try
             If Navigator1.Groups.Count > 0 Then
                 If MessageBox.Show("Are you sure you want to remove all sections and their items?", "Remove Sections", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
-                    _groupDeleted = True
+                    ' Clear raises no GroupRemoved, so each section is deleted from the project here;
+                    ' its items go with it through the group-node relation.
+                    For Each oGroup As Group In Navigator1.Groups
+                        Dim groupInfo As New GroupData(_projectData, CInt(oGroup.Tag))
+                        groupInfo.Delete()
+                    Next
                     Navigator1.Groups.Clear()
                     SetChanged(True)
                 End If

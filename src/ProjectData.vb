@@ -19,7 +19,7 @@ Imports System.Data.DataTable
 ''' by two relations. The document-level properties all read and write the table's single row at
 ''' index 0, so that row must exist before any of them is used.
 ''' </summary>
-Public Class DocumentData ' compileable
+Public Class ProjectData ' compileable
     Implements IDisposable
 
 #Region " Class Level Variables "
@@ -48,12 +48,12 @@ Public Class DocumentData ' compileable
     ''' Throws if the WriterPadDocument table has no rows. Both build paths leave one row there:
     ''' the default row, or the row read from the file.
     ''' </summary>
-    Public Property DocumentId() As Integer
+    Public Property ProjectId() As Integer
         Get
-            Return CType(_DocumentDataTable.Rows(0)("DocumentId"), Integer)
+            Return CType(_DocumentDataTable.Rows(0)("ProjectId"), Integer)
         End Get
         Set(ByVal Value As Integer)
-            _DocumentDataTable.Rows(0)("DocumentId") = Value
+            _DocumentDataTable.Rows(0)("ProjectId") = Value
         End Set
     End Property
 
@@ -180,9 +180,9 @@ Public Class DocumentData ' compileable
 
 #End Region
 
-#Region " DocumentDataSet "
+#Region " ProjectDataSet "
 
-    Public Property DocumentDataSet() As DataSet
+    Public Property ProjectDataSet() As DataSet
         Get
             Return _DocumentDataSet
         End Get
@@ -367,7 +367,7 @@ Public Class DocumentData ' compileable
 
             _DocumentDataTable.TableName = "WriterPadDocument"
 
-            _DocumentDataTable.Columns.Add(New Data.DataColumn("DocumentId", Type.GetType("System.Int32")))
+            _DocumentDataTable.Columns.Add(New Data.DataColumn("ProjectId", Type.GetType("System.Int32")))
             _DocumentDataTable.Columns.Add(New Data.DataColumn("Title"))
             _DocumentDataTable.Columns.Add(New Data.DataColumn("Author"))
             _DocumentDataTable.Columns.Add(New Data.DataColumn("Description"))
@@ -375,12 +375,12 @@ Public Class DocumentData ' compileable
             _DocumentDataTable.Columns.Add(New Data.DataColumn("Updated"))
             _DocumentDataTable.Columns.Add(New Data.DataColumn("LastSelectedNodeId", Type.GetType("System.Int32")))
 
-            _DocumentDataTable.Columns("DocumentId").AutoIncrement = True
-            _DocumentDataTable.Columns("DocumentId").Unique = True
+            _DocumentDataTable.Columns("ProjectId").AutoIncrement = True
+            _DocumentDataTable.Columns("ProjectId").Unique = True
 
             ' The primary key makes each id unique and allows rows to be found by id.
             Dim docPKCol(0) As DataColumn
-            docPKCol(0) = _DocumentDataTable.Columns("DocumentId")
+            docPKCol(0) = _DocumentDataTable.Columns("ProjectId")
             _DocumentDataTable.PrimaryKey = docPKCol
 
             _DocumentDataSet.Tables.Add(_DocumentDataTable)
@@ -392,7 +392,7 @@ Public Class DocumentData ' compileable
             _GroupDataTable.TableName = "Group"
 
             _GroupDataTable.Columns.Add(New Data.DataColumn("GroupId", Type.GetType("System.Int32")))
-            _GroupDataTable.Columns.Add(New Data.DataColumn("DocumentId", Type.GetType("System.Int32")))
+            _GroupDataTable.Columns.Add(New Data.DataColumn("ProjectId", Type.GetType("System.Int32")))
             _GroupDataTable.Columns.Add(New Data.DataColumn("Index", Type.GetType("System.Int32")))
             _GroupDataTable.Columns.Add(New Data.DataColumn("Text"))
             _GroupDataTable.Columns.Add(New Data.DataColumn("Description"))
@@ -438,9 +438,9 @@ Public Class DocumentData ' compileable
             ' create relationship between WriterPadDocument table and Group table
             ' i.e. a document will have 0 or more groups
 
-            Dim docGrpRel As DataRelation = New DataRelation("relDocumentGroup", _DocumentDataTable.Columns("DocumentId"), _GroupDataTable.Columns("DocumentId"))
+            Dim docGrpRel As DataRelation = New DataRelation("relDocumentGroup", _DocumentDataTable.Columns("ProjectId"), _GroupDataTable.Columns("ProjectId"))
             ' Nested makes WriteXml place each Group element inside its document element. The
-            ' relation also creates a foreign key, so a Group row needs a DocumentId that
+            ' relation also creates a foreign key, so a Group row needs a ProjectId that
             ' exists in WriterPadDocument.
             docGrpRel.Nested = True
             _DocumentDataSet.Relations.Add(docGrpRel)
@@ -479,7 +479,7 @@ Public Class DocumentData ' compileable
                 ' # |  Title            |  Author            |  Description        | Created                        | Updated                       | LastSelectedNodeId
                 Dim docDefaultRowData As String = "1|Untitled Document|Unknown Author|Default Document|" & Now.ToString & "|" & Now.ToString & "|" & "-1"
                 ' Fields are split on "|" and matched to columns by position.
-                ' "1|1|0|Section1|" gives GroupId 1, DocumentId 1, Index 0, Text "Section1",
+                ' "1|1|0|Section1|" gives GroupId 1, ProjectId 1, Index 0, Text "Section1",
                 ' and Description "" from the trailing pipe. The date text must not contain
                 ' "|", or every later field shifts.
                 Dim grpDefaultRowData As String = "1|1|0|Section1|"
@@ -564,7 +564,7 @@ Public Class DocumentData ' compileable
 
     End Sub
 
-    Public Function Copy() As DocumentData
+    Public Function Copy() As ProjectData
 
         Try
 
@@ -587,9 +587,9 @@ Public Class DocumentData ' compileable
             _DocumentDataSet.Relations.Clear()
             ' Going backwards clears Node, then Group, then WriterPadDocument, so child rows
             ' go before their parents.
-            For index = DocumentDataSet.Tables.Count - 1 To 0 Step -1
-                DocumentDataSet.Tables(index).Clear()
-                DocumentDataSet.Tables(index).Dispose()
+            For index = ProjectDataSet.Tables.Count - 1 To 0 Step -1
+                ProjectDataSet.Tables(index).Clear()
+                ProjectDataSet.Tables(index).Dispose()
             Next
 
             _DocumentDataSet.Dispose()
