@@ -73,6 +73,7 @@ Partial Public Class RibbonForm
         Me.Location = My.Settings.MainFormLocation
         _navStyle = CType(My.Settings.MainFormNavStyle, NavStyle)
         _navTheme = My.Settings.MainFormNavTheme
+        Navigator1.Theme = _navTheme
         _includeHeaders = My.Settings.IncludeHeaders
         _textIndent = My.Settings.TextSpacing
     End Sub

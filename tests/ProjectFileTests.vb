@@ -1,3 +1,6 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+
 Public Class ProjectFileTests
 
     <Fact>
@@ -61,5 +64,226 @@ Public Class ProjectFileTests
                End Sub)
         Ui.Run(Sub(main) Assert.Equal(MRUManager.GetDisplayName(good, 50), main.Ribbon1.ApplicationButton.RecentFiles(0)))
     End Sub
+
+    <Fact>
+    Public Sub NewFromTemplateOpensTheChosenTemplateThenAsksForItsInfo()
+        Dim template As String = Projects.NewPath("novel.wxt")
+        File.Copy(Projects.Sample(), template)
+        Ui.Run(Sub(main)
+                   Ui.ExpectFile("Open", template)
+                   Ui.Expect("Project", Sub(f)
+                                            CType(f, ProjectDialog).txtTitle.Text = "My Novel"
+                                            Ui.Click(f, "OK")
+                                        End Sub)
+                   Ui.MenuClick(main, "New from Template")
+                   Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
+                   Assert.StartsWith("WriterPad - My Novel", main.Ribbon1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheEditsWithTheSchemaAndTheTitleLosesItsChangeMark()
+        Dim project As String = Projects.Sample("Item3")
+        Dim copy As String = Projects.NewPath("copy.wxp")
+        Ui.Run(Sub(main)
+                   main.ContentBox.AppendText(" edited")
+                   Assert.EndsWith("*", main.Ribbon1.Text)
+                   Ui.Press(main, "ctrl+s")
+                   Assert.DoesNotContain("*", main.Ribbon1.Text)
+                   Assert.Equal("Text of Item3 edited", TextOf(New ProjectData(project).Groups(1).Nodes(0)))
+                   Ui.ExpectFile("Save As", copy)
+                   Ui.MenuClick(main, "Save As", "Save as WriterPad Project")
+                   Assert.Contains("<xs:schema", File.ReadAllText(copy))
+                   Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(copy))
+                   Assert.Equal("WriterPad - Sample (" & copy & ") ", main.Ribbon1.Text)
+               End Sub, project)
+        ' A project never saved asks for a file name.
+        Dim blank As String = Projects.NewPath("blank.wxp")
+        Ui.Run(Sub(main)
+                   Ui.Expect("Project", "OK")
+                   Ui.Expect("Edit Section", "OK")
+                   Ui.Expect("Edit Item", "OK")
+                   Ui.MenuClick(main, "New")
+                   Ui.ExpectFile("Save As", blank)
+                   Ui.MenuClick(main, "Save")
+                   Assert.Equal("Section1: Item1", Projects.Outline(blank))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsTemplateWritesACopyWithInfoDatesAndSelectionReset()
+        Dim project As String = Projects.Sample("Item2")
+        Dim template As String = Projects.NewPath("sample.wxt")
+        Ui.Run(Sub(main)
+                   Ui.ExpectFile("Save As", template)
+                   Ui.MenuClick(main, "Save As", "Save as Template")
+                   Assert.StartsWith("WriterPad - Sample", main.Ribbon1.Text)
+               End Sub, project)
+        Dim data As New ProjectData(template)
+        Assert.Equal({"Untitled", "Unknown", "", "-1"}, {data.Title, data.Author, data.Description, data.LastSelectedNodeId.ToString()})
+        Assert.Equal({Date.MinValue, Date.MinValue}, {data.Created, data.Updated})
+        Assert.Equal(Projects.Outline(project), Projects.Outline(template))
+        Assert.Equal("Sample", New ProjectData(project).Title)
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheWholeProjectAsRtfOrTextWithCaptionsWhenOptionsSaySo()
+        Dim plain As String = Projects.NewPath("plain.txt")
+        Dim headed As String = Projects.NewPath("headed.txt")
+        Dim rtf As String = Projects.NewPath("headed.rtf")
+        Ui.Run(Sub(main)
+                   For Each headers As Boolean In {False, True}
+                       Ui.Expect("Options", Sub(f)
+                                                CType(f, OptionsDialog).chkIncludeHeaders.Checked = headers
+                                                Ui.Click(f, "OK")
+                                            End Sub)
+                       Ui.MenuClick(main, "Options")
+                       Ui.ExpectFile("Save As", If(headers, headed, plain))
+                       Ui.MenuClick(main, "Save As", "Save as Text File")
+                   Next
+                   Ui.ExpectFile("Save As", rtf)
+                   Ui.MenuClick(main, "Save As", "Save as RTF File")
+               End Sub, Projects.Sample("Item1"))
+        Dim lines = Function(path As String) String.Join("|", File.ReadAllLines(path).Where(Function(l) l.Trim().Length > 0))
+        Assert.Equal("Text of Item1|Text of Item2|Text of Item2a|Text of Item3", lines(plain))
+        Assert.Equal("SECTION1|Item1|Text of Item1|Item2|Text of Item2|Item2a|Text of Item2a|SECTION2|Item3|Text of Item3", lines(headed))
+        Dim box As New RichTextBox With {.Rtf = File.ReadAllText(rtf)}
+        Assert.Equal(File.ReadAllText(headed).Replace(vbCrLf, vbLf).Trim(), box.Text.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub ImportMakesAnImportedFileItemOrANewProjectWhenNoneIsOpen()
+        Dim txt As String = Projects.NewPath("notes.txt")
+        File.WriteAllText(txt, "Plain notes")
+        Dim rtf As String = Projects.NewPath("notes.rtf")
+        File.WriteAllText(rtf, "{\rtf1\ansi Rich {\b bold} notes\par}")
+        Ui.Run(Sub(main)
+                   Ui.ExpectFile("Open", txt)
+                   Ui.MenuClick(main, "Open", "Open Text File")
+                   Assert.Equal("Section1: Item1", Projects.Outline(main))
+                   Assert.Equal("Plain notes", main.ContentBox.Text)
+               End Sub)
+        Ui.Run(Sub(main)
+                   Ui.ExpectFile("Open", rtf)
+                   Ui.Expect("Edit Item", "OK")
+                   Ui.MenuClick(main, "Open", "Open RTF File")
+                   Assert.Equal("Section1: Item1, Item2 (Item2a), Imported File | Section2: Item3", Projects.Outline(main))
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   main.Navigator1.Groups(0).Nodes(2).Select()
+                   Assert.Equal("Rich bold notes", main.ContentBox.Text.Trim())
+                   main.ContentBox.Select(5, 4)
+                   Assert.True(main.ContentBox.SelectionFont.Bold)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub CloseAsksToSaveThenEmptiesTheNavigatorAndEditor()
+        Dim project As String = Projects.Sample("Item1")
+        For Each answer As String In {"Yes", "No"}
+            Ui.Run(Sub(main)
+                       main.ContentBox.AppendText(" " & answer)
+                       Ui.Expect("Save Current Project?", answer)
+                       If answer = "Yes" Then Ui.MenuClick(main, "Close") Else Ui.Press(main, "ctrl+w")
+                       Assert.Equal(0, main.Navigator1.Groups.Count)
+                       Assert.Equal("", main.ContentBox.Text)
+                       Assert.False(main.NavRibbonToolbar.Enabled)
+                       Assert.Equal("WriterPad", main.Ribbon1.Text)
+                   End Sub, project)
+        Next
+        Assert.Equal("Text of Item1 Yes", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksToSaveAndTheWindowAndOptionsComeBackOnTheNextStart()
+        Dim project As String = Projects.Sample("Item1")
+        Dim options As Object() = Nothing
+        Dim bounds As Drawing.Rectangle
+        Ui.Run(Sub(main)
+                   bounds = main.Bounds
+                   Ui.Expect("Options", Sub(f)
+                                            Dim dialog As OptionsDialog = CType(f, OptionsDialog)
+                                            options = {dialog.NavTheme, dialog.SpacingSize, dialog.IncludeHeaders}
+                                            dialog.NavTheme = PureComponents.Navigator.NavigatorTheme.OfficeXP
+                                            dialog.SpacingSize = 33
+                                            dialog.chkIncludeHeaders.Checked = Not dialog.IncludeHeaders
+                                            Ui.Click(f, "OK")
+                                        End Sub)
+                   Ui.MenuClick(main, "Options")
+                   main.Bounds = New Drawing.Rectangle(30, 40, 700, 500)
+                   main.ContentBox.AppendText(" kept")
+                   Ui.Expect("Save Project", "Yes")
+                   Ui.MenuClick(main, "Exit")
+                   Assert.True(main.IsDisposed)
+               End Sub, project)
+        Assert.Equal("Text of Item1 kept", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
+        ' The next start puts them back; Ctrl+Q then exits with the options as they were.
+        Ui.Run(Sub(main)
+                   Assert.Equal(New Drawing.Rectangle(30, 40, 700, 500), main.Bounds)
+                   Assert.Equal(PureComponents.Navigator.NavigatorTheme.OfficeXP, main.Navigator1.Theme)
+                   Dim restored As Object() = Nothing
+                   Ui.Expect("Options", Sub(f)
+                                            Dim dialog As OptionsDialog = CType(f, OptionsDialog)
+                                            restored = {dialog.NavTheme, dialog.SpacingSize, dialog.IncludeHeaders}
+                                            dialog.NavTheme = options(0)
+                                            dialog.SpacingSize = options(1)
+                                            dialog.chkIncludeHeaders.Checked = options(2)
+                                            Ui.Click(f, "OK")
+                                        End Sub)
+                   Ui.MenuClick(main, "Options")
+                   Assert.Equal({PureComponents.Navigator.NavigatorTheme.OfficeXP, 33, Not options(2)}, restored)
+                   main.Bounds = bounds
+                   Ui.Press(main, "ctrl+q")
+                   Assert.True(main.IsDisposed)
+               End Sub)
+        ' Closing the window asks too: Cancel keeps it open, No closes it without saving.
+        Ui.Run(Sub(main)
+                   Assert.Equal({options(0), bounds}, {main.Navigator1.Theme, main.Bounds})
+                   main.ContentBox.AppendText(" lost")
+                   Ui.Expect("Save Project", "Cancel")
+                   main.Close()
+                   Assert.False(main.IsDisposed)
+                   Ui.Expect("Save Project", "No")
+                   main.Close()
+                   Assert.True(main.IsDisposed)
+               End Sub, project)
+        Assert.Equal("Text of Item1 kept", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
+    End Sub
+
+    <Fact>
+    Public Sub PrintingOpensItsDialogsAndEachPageHandlerPrintsItsMergedContent()
+        ' This host has no printer: Mono's page setup, preview and Print() stop at "No printers are
+        ' installed", so a page is raised on each document directly. Its USER32 SendMessage formats
+        ' nothing here and returns 0, so a page holding any merged text asks for more pages.
+        Dim raisePage As Reflection.MethodInfo = GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Ui.Run(Sub(main)
+                   Ui.Expect("Error", "OK")
+                   Ui.MenuClick(main, "Print", "Page Setup")
+                   Ui.Expect("Error", "OK")
+                   Ui.Expect("", Sub(f) f.Close())
+                   Ui.MenuClick(main, "Print", "Print Preview")
+                   Ui.Expect("Print", "Cancel")
+                   Ui.Press(main, "ctrl+p")
+                   ' A right press on Section1's header chooses the section its menu acts on.
+                   GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.Navigator1, {New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0)})
+                   Dim prints As New Dictionary(Of PrintDocument, Action) From {
+                       {main.PrintDocument1, Sub() Ui.MenuClick(main, "Print", "Print")},
+                       {main.PrintGroup1, Sub() main.Navigator1.Groups(0).ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Print Group Content").PerformClick()},
+                       {main.PrintNode1, Sub() main.Navigator1.SelectedNode.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Print Node Content").PerformClick()}}
+                   For Each job In prints
+                       Ui.Expect("Print", "OK")
+                       Assert.Throws(Of InvalidPrinterException)(job.Value)
+                       Dim page As New PrintPageEventArgs(Graphics.FromImage(New Bitmap(850, 1100)), New Rectangle(100, 100, 650, 900), New Rectangle(0, 0, 850, 1100), New PageSettings)
+                       raisePage.Invoke(job.Key, {page})
+                       Assert.True(page.HasMorePages)
+                   Next
+               End Sub, Projects.Sample("Item2"))
+    End Sub
+
+    ''' <summary>
+    ''' The text of an item saved as RTF.
+    ''' </summary>
+    Private Shared Function TextOf(ByVal item As NodeData) As String
+        Return New RichTextBox With {.Rtf = item.Content}.Text.TrimEnd()
+    End Function
 
 End Class

@@ -100,6 +100,25 @@ Friend Module Ui
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Presses keys in the form's window as a user would, e.g. "ctrl+s" (xdotool's key names; SendKeys
+    ''' types nothing under Mono), and waits until the form (KeyPreview on) has handled a key that is
+    ''' not a modifier. Mono takes the window's focus only from elsewhere, so the focus goes to the
+    ''' pointer's window (1) first.
+    ''' </summary>
+    Friend Sub Press(ByVal form As Form, ByVal names As String)
+        Dim pressed As Boolean = False
+        Dim handler As KeyEventHandler = Sub(s, e) pressed = pressed OrElse Not {Keys.ControlKey, Keys.ShiftKey, Keys.Menu}.Contains(e.KeyCode)
+        AddHandler form.KeyDown, handler
+        Diagnostics.Process.Start("xdotool", "windowfocus 1 windowfocus --sync " & form.Handle.ToString() & " key " & names).WaitForExit()
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        Do Until pressed OrElse Date.Now > deadline
+            System.Windows.Forms.Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        RemoveHandler form.KeyDown, handler
+    End Sub
+
     Friend Sub Click(ByVal form As Control, ByVal text As String)
         Controls(form).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Sub

@@ -284,7 +284,7 @@ Namespace PureComponents.Navigator
             Next
         End Sub
 
-        ''' <summary>Puts a node at newIndex without add or remove events, then reports it and every shifted node here, so stored positions stay in order.</summary>
+        ''' <summary>Puts a node at newIndex without add or remove events, then reports it and every node that shifted here or in the collection it left.</summary>
         Friend Sub Move(ByVal item As Node, ByVal newIndex As Integer)
             Dim source As NodeCollection = item._owner
             Dim sourceBefore As New List(Of Node)(source.Items)
