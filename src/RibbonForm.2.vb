@@ -15,6 +15,8 @@ Partial Public Class RibbonForm
                     Return
                 Case e.Control And Keys.H
                     Me.ReplaceRibbonButtonGroupItem_Click(sender, e)
+                    ' Ctrl+H would also reach the editor as a backspace.
+                    e.SuppressKeyPress = True
                     Return
                 Case e.Control And Keys.V
                     Me.PasteRibbonButton_Click(sender, e)

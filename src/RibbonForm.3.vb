@@ -618,6 +618,7 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs) Handles CopyRibbonButtonGroupItem.Click
         Try
             ContentBox.Copy()
+            ResetPaste()
         Catch ex As Exception
             Throw
         End Try
@@ -648,12 +649,12 @@ Partial Public Class RibbonForm
                     Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
                 ' do you want to replace the selected text?
                 If ContentBox.SelectionLength > 0 Then
-                    ' Answering No moves SelectionStart to the end of the selection before
+                    ' Answering No puts the caret at the end of the selection before
                     ' pasting; answering Yes pastes over the selection.
                     If MessageBox.Show("Do you want to paste over the current selection?", _
                         "Paste Over?", MessageBoxButtons.YesNo) = DialogResult.No Then
                         ' cursor after selected text
-                        ContentBox.SelectionStart = ContentBox.SelectionStart + ContentBox.SelectionLength
+                        ContentBox.Select(ContentBox.SelectionStart + ContentBox.SelectionLength, 0)
                     End If
                 End If
                 ' paste the data

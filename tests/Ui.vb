@@ -137,4 +137,11 @@ Friend Module Ui
         Next
     End Sub
 
+    ''' <summary>
+    ''' The message of a message box (Mono draws it; no control holds it).
+    ''' </summary>
+    Friend Function MessageText(ByVal box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box))
+    End Function
+
 End Module

@@ -1,0 +1,262 @@
+Imports PureComponents.ActionSet.Items
+Imports PureComponents.ActionSet.RibbonUI
+
+''' <summary>
+''' The editor's jobs (Home tab, editor menu, keys) on the sample project, Item1 ("Text of Item1")
+''' selected. Mono's rich text box adds empty paragraphs at the end on RTF pastes and style
+''' changes, so some comparisons trim them.
+''' </summary>
+Public Class EditorTests
+
+    <Fact>
+    Public Sub CutCopyPasteAndDeleteAndPasteAsksBeforePastingOverTheSelection()
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   System.Windows.Forms.Clipboard.Clear()
+                   box.AppendText(".")
+                   Assert.False(main.PasteRibbonButton.Enabled)
+                   box.Select(8, 5)
+                   box.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "&Copy").PerformClick()
+                   Assert.True(main.PasteRibbonButton.Enabled)
+                   box.Select(0, 4)
+                   Ui.Expect("Paste Over?", "Yes")
+                   main.PasteRibbonButton.PerformClick()
+                   Assert.Equal("Item1 of Item1.", box.Text.TrimEnd())
+                   box.Select(6, 3)
+                   main.CutRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal("Item1 Item1.", box.Text.TrimEnd())
+                   box.Select(0, 6)
+                   Ui.Expect("Paste Over?", "No")
+                   main.PasteRibbonButton.PerformClick()
+                   Assert.Equal("Item1 of Item1.", box.Text.TrimEnd())
+                   box.Select(9, 0)
+                   main.DeleteRibbonButtonGroupItem.PerformClick()
+                   box.Select(0, 6)
+                   main.DeleteRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal("of tem1.", box.Text.TrimEnd())
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub FontDialogStyleButtonsAndKeysFormatTheSelectionAndCtrlTSwapsCharacters()
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   box.Select(0, 0)
+                   Press(box, "shift+Right shift+Right shift+Right shift+Right")
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   Assert.True(box.SelectionFont.Bold)
+                   Press(box, "Home Right Right Right Right Right shift+Right shift+Right ctrl+i")
+                   Assert.True(box.SelectionFont.Italic)
+                   Press(box, "Home Right Right Right Right Right Right Right Right shift+Right shift+Right shift+Right shift+Right shift+Right ctrl+u")
+                   Assert.True(box.SelectionFont.Underline)
+                   ' The buttons follow the caret, in "Text" and then in "of".
+                   Press(box, "Home Right Right")
+                   Assert.Equal({True, False}, {main.BoldRibbonButtonGroupItem.Selected, main.ItalicRibbonButtonGroupItem.Selected})
+                   Press(box, "Right Right Right Right")
+                   Assert.Equal({False, True}, {main.BoldRibbonButtonGroupItem.Selected, main.ItalicRibbonButtonGroupItem.Selected})
+                   box.Select(0, 4)
+                   Ui.Expect("Font", Sub(f)
+                                         Dim size As ListBox = Ui.Controls(f).OfType(Of ListBox)().First(Function(l) l.Text = "12")
+                                         size.SelectedIndex = size.FindStringExact("20")
+                                         Ui.Click(f, "OK")
+                                     End Sub)
+                   main.FontRibbonButton.PerformClick()
+                   Assert.True(box.SelectionFont.Bold AndAlso box.SelectionFont.Size = 20)
+                   box.Select(2, 0)
+                   Press(box, "ctrl+t")
+                   Assert.StartsWith("Txet of Item1", box.Text)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeCaseRewritesTheSelection()
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   box.Text = "a TALE of two. cities"
+                   For Each change As String() In {New String() {"UPPERCASE", "A TALE OF TWO. CITIES"}, New String() {"lowercase", "a tale of two. cities"},
+                                                   New String() {"Sentence case", "A tale of two. cities"}, New String() {"Title Case", "A Tale Of Two. Cities"}}
+                       box.SelectAll()
+                       MenuClick(main.CaseRibbonDropDownButton, change(0))
+                       Assert.Equal(change(1), box.Text)
+                   Next
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub AlignmentAndFixSpacesChangeTheSelection()
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   box.Text = "one  two    three"
+                   box.SelectAll()
+                   main.CenterRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal(HorizontalAlignment.Center, box.SelectionAlignment)
+                   main.RightRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal(HorizontalAlignment.Right, box.SelectionAlignment)
+                   main.LeftRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal(HorizontalAlignment.Left, box.SelectionAlignment)
+                   main.FixSpacesRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal("one two  three", box.Text)
+                   ' Mono shows no bullets or indents (a host limit): these only have to run.
+                   main.BulletsRibbonButtonGroupItem.PerformClick()
+                   main.IndentRibbonButtonGroupItem.PerformClick()
+                   main.OutdentRibbonButtonGroupItem.PerformClick()
+                   For Each item As RibbonMenuTopLevelItem In main.IndentsRibbonDropDownButton.MenuItems.OfType(Of RibbonMenuTopLevelItem)()
+                       MenuClick(main.IndentsRibbonDropDownButton, item.Text)
+                   Next
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoWorkAndTheirButtonsAreEnabledAsTheEditorAllows()
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   Assert.False(main.UndoRibbonButton.Enabled OrElse main.RedoRibbonButton.Enabled)
+                   box.Select(box.TextLength, 0)
+                   Press(box, "space m o r e")
+                   Assert.True(main.UndoRibbonButton.Enabled AndAlso Not main.RedoRibbonButton.Enabled)
+                   main.UndoRibbonButton.PerformClick()
+                   Assert.Equal("Text of Item1", box.Text)
+                   Assert.True(main.RedoRibbonButton.Enabled)
+                   main.RedoRibbonButton.PerformClick()
+                   Assert.Equal("Text of Item1 more", box.Text)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub SpellCheckReplacesDeletesAndAddsTheWordsTheUserChooses()
+        Dim userFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dictionaries", "user.dic")
+        Dim suggestions As String = ""
+        Try
+            Ui.Run(Sub(main)
+                       main.ContentBox.Text = "We writte the the wrold qzxvbn today."
+                       Ui.Expect("Spell Check", Sub(f)
+                                                    suggestions = String.Join(",", Ui.Controls(f).OfType(Of ListBox)().First().Items.Cast(Of String)())
+                                                    Ui.Controls(f).First(Function(c) c.Name = "txtReplacement").Text = "write"
+                                                    Ui.Click(f, "Replace")
+                                                End Sub)
+                       Ui.Expect("Spell Check", "Delete")
+                       Ui.Expect("Spell Check", "Delete")
+                       Ui.Expect("Spell Check", "Add")
+                       main.SpellCheckRibbonButton.PerformClick()
+                       Assert.Equal("We write the qzxvbn today.", main.ContentBox.Text)
+                   End Sub, Projects.Sample("Item1"))
+            Assert.Contains("write", suggestions.Split(","c))
+            Assert.Contains("qzxvbn", File.ReadAllLines(userFile))
+        Finally
+            If File.Exists(userFile) Then File.WriteAllLines(userFile, File.ReadAllLines(userFile).Where(Function(l) l <> "qzxvbn"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FindWalksItemsAndSectionsAndHonoursStartFromBeginningMatchCaseAndWholeWord()
+        Ui.Run(Sub(main)
+                   Press(main.ContentBox, "ctrl+f")
+                   Dim dialog As FindReplaceDialog = Finder()
+                   dialog.txtFind.Text = "Item"
+                   Dim found As New List(Of String)
+                   For i As Integer = 1 To 3
+                       dialog.btnFind.PerformClick()
+                       found.Add(main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
+                   Next
+                   Assert.Equal({"Item1:Item", "Item2:Item", "Item3:Item"}, found)
+                   Ui.Expect("End of Document", "OK")
+                   dialog.btnFind.PerformClick()
+                   Assert.True(dialog.IsDisposed)
+                   main.FindRibbonButtonGroupItem.PerformClick()
+                   dialog = Finder()
+                   dialog.txtFind.Text = "Text"
+                   dialog.chkBeginning.Checked = True
+                   dialog.btnFind.PerformClick()
+                   Assert.Equal("Item1:Text", main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
+                   dialog.txtFind.Text = "text"
+                   dialog.chkMatchCase.Checked = True
+                   Ui.Expect("End of Document", "OK")
+                   dialog.btnFind.PerformClick()
+                   main.FindRibbonButtonGroupItem.PerformClick()
+                   dialog = Finder()
+                   dialog.txtFind.Text = "Item"
+                   dialog.chkBeginning.Checked = True
+                   dialog.chkMatchWord.Checked = True
+                   Ui.Expect("End of Document", "OK")
+                   dialog.btnFind.PerformClick()
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceMovesOnToTheNextMatchAndReplaceAllCountsItsReplacements()
+        Ui.Run(Sub(main)
+                   main.ReplaceRibbonButtonGroupItem.PerformClick()
+                   Dim dialog As FindReplaceDialog = Finder()
+                   dialog.txtFind.Text = "Item"
+                   dialog.txtReplace.Text = "Entry"
+                   dialog.btnFind.PerformClick()
+                   dialog.btnReplace.PerformClick()
+                   Assert.Equal("Item2:Item", main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
+                   dialog.Close()
+                   Press(main.ContentBox, "ctrl+h")
+                   dialog = Finder()
+                   Assert.Equal("Item", dialog.txtFind.Text)
+                   Assert.Equal("Text of Item2", main.ContentBox.Text.TrimEnd())
+                   dialog.txtFind.Text = "Text"
+                   dialog.txtReplace.Text = "Body"
+                   Dim message As String = ""
+                   Ui.Expect("End of Document", "OK")
+                   Ui.Expect("Replace All", Sub(f)
+                                                message = Ui.MessageText(f)
+                                                Ui.Click(f, "OK")
+                                            End Sub)
+                   dialog.btnReplaceAll.PerformClick()
+                   Assert.Equal("3 occurances of 'Text' replaced.", message)
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Assert.Equal("Body of Entry1", main.ContentBox.Text.TrimEnd())
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub SelectAllSelectsTheWholeText()
+        Ui.Run(Sub(main)
+                   main.SelectAllRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal("Text of Item1", main.ContentBox.SelectedText)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub WordCountFollowsTheTextAndTheTitleMarksUnsavedChanges()
+        Ui.Run(Sub(main)
+                   Assert.Equal("3 words", main.WordCountRibbonTextBox.Text)
+                   Assert.False(main.Ribbon1.Text.EndsWith("*"))
+                   main.ContentBox.Select(main.ContentBox.TextLength, 0)
+                   main.ContentBox.SelectedText = " don't stop"
+                   Assert.Equal("5 words", main.WordCountRibbonTextBox.Text)
+                   Assert.EndsWith("*", main.Ribbon1.Text)
+                   Ui.MenuClick(main, "Save")
+                   Assert.False(main.Ribbon1.Text.EndsWith("*"))
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    ''' <summary>
+    ''' Presses keys (xdotool's names) in the editor, as Ui.Press does in the form.
+    ''' </summary>
+    Private Shared Sub Press(ByVal box As RichTextBoxAdvanced, ByVal names As String)
+        box.Focus()
+        Ui.Press(box.FindForm(), names)
+    End Sub
+
+    ''' <summary>
+    ''' The Find / Replace dialog last opened.
+    ''' </summary>
+    Private Shared Function Finder() As FindReplaceDialog
+        Return System.Windows.Forms.Application.OpenForms.OfType(Of FindReplaceDialog)().Last()
+    End Function
+
+    ''' <summary>
+    ''' Opens a ribbon drop-down button's menu and clicks its entry text.
+    ''' </summary>
+    Private Shared Sub MenuClick(ByVal button As RibbonDropDownButton, ByVal text As String)
+        button.PerformClick()
+        Dim item As ToolStripMenuItem = button.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = text)
+        button.ContextMenuStrip.Close()
+        item.PerformClick()
+    End Sub
+
+End Class
