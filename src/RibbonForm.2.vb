@@ -244,9 +244,10 @@ Partial Public Class RibbonForm
             nodeInfo.Level = oNode.IndentLevel
             If oNode.Parent IsNot Nothing Then
                 nodeInfo.ParentId = CInt(oNode.Parent.Tag)
+            Else
+                nodeInfo.ParentId = -1
             End If
             nodeInfo.Save()
-            _nodeChanged = False
         Catch ex As Exception
             Throw
         End Try

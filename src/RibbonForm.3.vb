@@ -491,6 +491,8 @@ Partial Public Class RibbonForm
 
     Private Sub AddNodeContentMenuItem_Click(ByVal sender As Object, _
             ByVal e As System.EventArgs)
+        ' save the current node info
+        SaveNode(Navigator1.SelectedNode)
         ' With a selection only the selected RTF becomes the new page; with none, the whole box
         ' content is copied into it.
         If ContentBox.SelectionLength > 0 Then

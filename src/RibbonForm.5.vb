@@ -708,6 +708,8 @@ Partial Public Class RibbonForm
     Private Sub MoveNode(ByVal oNode As Node, Optional ByVal targetGroup As Group = Nothing, Optional ByVal targetNode As Node = Nothing)
         Try
             If Not oNode Is Nothing Then
+                ' save current node info, so NodeAdded does not store the moved node a second time
+                SaveNode(Navigator1.SelectedNode)
                 ' The stored content is read before the node is detached and reselected, and is
                 ' put back into ContentBox afterwards.
                 Dim content As String = GetNodeContent(oNode)
@@ -722,6 +724,7 @@ Partial Public Class RibbonForm
                     targetGroup.Nodes.Add(oNode)
                     targetGroup.Select()
                 End If
+                SaveChildGroups(oNode)
 
                 ' This makes the next SaveNode write the new GroupId, ParentId, Level and Index.
                 _nodeChanged = True
@@ -740,6 +743,18 @@ Partial Public Class RibbonForm
         Catch ex As Exception
             Throw
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores the section of each of oNode's descendants, which follow it into another section.
+    ''' </summary>
+    Private Sub SaveChildGroups(ByVal oNode As Node)
+        For Each child As Node In oNode.Nodes
+            Dim nData As New NodeData(_projectData, CInt(child.Tag))
+            nData.GroupId = CInt(child.Group.Tag)
+            nData.Save()
+            SaveChildGroups(child)
+        Next
     End Sub
 
     Private Sub AddNode(ByVal newTitle As String, ByVal content As String, Optional ByVal isChild As Boolean = False)
