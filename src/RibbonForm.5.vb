@@ -749,12 +749,16 @@ Partial Public Class RibbonForm
     ''' Stores the section of each of oNode's descendants, which follow it into another section.
     ''' </summary>
     Private Sub SaveChildGroups(ByVal oNode As Node)
-        For Each child As Node In oNode.Nodes
-            Dim nData As New NodeData(_projectData, CInt(child.Tag))
-            nData.GroupId = CInt(child.Group.Tag)
-            nData.Save()
-            SaveChildGroups(child)
-        Next
+        Try
+            For Each child As Node In oNode.Nodes
+                Dim nData As New NodeData(_projectData, CInt(child.Tag))
+                nData.GroupId = CInt(child.Group.Tag)
+                nData.Save()
+                SaveChildGroups(child)
+            Next
+        Catch ex As Exception
+            Throw
+        End Try
     End Sub
 
     Private Sub AddNode(ByVal newTitle As String, ByVal content As String, Optional ByVal isChild As Boolean = False)

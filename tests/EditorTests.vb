@@ -76,7 +76,7 @@ Public Class EditorTests
                    For Each change As String() In {New String() {"UPPERCASE", "A TALE OF TWO. CITIES"}, New String() {"lowercase", "a tale of two. cities"},
                                                    New String() {"Sentence case", "A tale of two. cities"}, New String() {"Title Case", "A Tale Of Two. Cities"}}
                        box.SelectAll()
-                       MenuClick(main.CaseRibbonDropDownButton, change(0))
+                       Ui.MenuClick(main.CaseRibbonDropDownButton, change(0))
                        Assert.Equal(change(1), box.Text)
                    Next
                End Sub, Projects.Sample("Item1"))
@@ -101,7 +101,7 @@ Public Class EditorTests
                    main.IndentRibbonButtonGroupItem.PerformClick()
                    main.OutdentRibbonButtonGroupItem.PerformClick()
                    For Each item As RibbonMenuTopLevelItem In main.IndentsRibbonDropDownButton.MenuItems.OfType(Of RibbonMenuTopLevelItem)()
-                       MenuClick(main.IndentsRibbonDropDownButton, item.Text)
+                       Ui.MenuClick(main.IndentsRibbonDropDownButton, item.Text)
                    Next
                End Sub, Projects.Sample("Item1"))
     End Sub
@@ -248,15 +248,5 @@ Public Class EditorTests
     Private Shared Function Finder() As FindReplaceDialog
         Return System.Windows.Forms.Application.OpenForms.OfType(Of FindReplaceDialog)().Last()
     End Function
-
-    ''' <summary>
-    ''' Opens a ribbon drop-down button's menu and clicks its entry text.
-    ''' </summary>
-    Private Shared Sub MenuClick(ByVal button As RibbonDropDownButton, ByVal text As String)
-        button.PerformClick()
-        Dim item As ToolStripMenuItem = button.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text = text)
-        button.ContextMenuStrip.Close()
-        item.PerformClick()
-    End Sub
 
 End Class

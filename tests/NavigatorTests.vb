@@ -215,11 +215,14 @@ Public Class NavigatorTests
     Private Shared Sub Mouse(ByVal p As Point, ByVal actions As String, Optional ByVal whileRunning As Action = Nothing)
         Dim xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} {2}", p.X, p.Y, actions)) With {.UseShellExecute = False})
         If whileRunning IsNot Nothing Then whileRunning()
+        ' The window handles the actions while they run, and what they sent last after.
+        Do
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop Until xdotool.HasExited
         For i As Integer = 1 To 20
-            Do
-                System.Windows.Forms.Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Loop Until xdotool.HasExited
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(10)
         Next
     End Sub
 

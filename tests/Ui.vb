@@ -87,8 +87,16 @@ Friend Module Ui
     ''' first).
     ''' </summary>
     Friend Sub MenuClick(ByVal main As RibbonForm, ByVal ParamArray path() As String)
-        Dim menu As ContextMenuStrip = main.Ribbon1.ApplicationButton.ContextMenuStrip
-        main.Ribbon1.ApplicationButton.PerformClick()
+        MenuClick(main.Ribbon1.ApplicationButton, path)
+    End Sub
+
+    ''' <summary>
+    ''' Opens a ribbon button's menu (the application button's, a drop-down button's) and clicks the
+    ''' entry at the end of path.
+    ''' </summary>
+    Friend Sub MenuClick(ByVal button As PureComponents.ActionSet.RibbonUI.RibbonButton, ByVal ParamArray path() As String)
+        Dim menu As ContextMenuStrip = button.ContextMenuStrip
+        button.PerformClick()
         Dim items As ToolStripItemCollection = menu.Items
         Dim item As ToolStripMenuItem = Nothing
         For Each text As String In path

@@ -12,12 +12,10 @@ Namespace NetSpell.SpellChecker
         Inherits EventArgs
         Private _word As String
         Private _textIndex As Integer
-        Private _wordIndex As Integer
 
-        Public Sub New(word As String, textIndex As Integer, wordIndex As Integer)
+        Public Sub New(word As String, textIndex As Integer)
             _word = word
             _textIndex = textIndex
-            _wordIndex = wordIndex
         End Sub
 
         ''' <summary>The word; for DeletedWord, exactly the characters removed (the word and a space beside it).</summary>
@@ -32,13 +30,6 @@ Namespace NetSpell.SpellChecker
                 Return _textIndex
             End Get
         End Property
-
-        ''' <summary>The word's number (from 0) among the words checked in this run.</summary>
-        Public ReadOnly Property WordIndex As Integer
-            Get
-                Return _wordIndex
-            End Get
-        End Property
     End Class
 
     ''' <summary>A word replaced at TextIndex by ReplacementWord.</summary>
@@ -46,8 +37,8 @@ Namespace NetSpell.SpellChecker
         Inherits SpellingEventArgs
         Private _replacementWord As String
 
-        Public Sub New(word As String, textIndex As Integer, wordIndex As Integer, replacementWord As String)
-            MyBase.New(word, textIndex, wordIndex)
+        Public Sub New(word As String, textIndex As Integer, replacementWord As String)
+            MyBase.New(word, textIndex)
             _replacementWord = replacementWord
         End Sub
 
@@ -92,7 +83,6 @@ Namespace NetSpell.SpellChecker
             Dim ignoreAll As New HashSet(Of String)
             Dim replaceAll As New System.Collections.Generic.Dictionary(Of String, String)
             Dim position = 0
-            Dim wordIndex = -1
             Do
                 Dim match = WordPattern.Match(_text, position)
                 If Not match.Success Then Exit Do
@@ -100,20 +90,19 @@ Namespace NetSpell.SpellChecker
                 Dim index = match.Index
                 position = index + word.Length
                 If word.Any(AddressOf Char.IsDigit) Then Continue Do
-                wordIndex += 1
 
                 Dim previous = PreviousWord.Match(_text, 0, index)
                 Dim doubled = previous.Success AndAlso String.Equals(previous.Groups(1).Value, word, StringComparison.OrdinalIgnoreCase)
                 Dim choice = "Ignore"
                 Dim replacement = ""
                 If doubled Then
-                    RaiseEvent DoubledWord(Me, New SpellingEventArgs(word, index, wordIndex))
+                    RaiseEvent DoubledWord(Me, New SpellingEventArgs(word, index))
                     If ShowDialog Then choice = SpellingForm.Ask(_text, index, word, True, Nothing, replacement)
                 ElseIf replaceAll.ContainsKey(word) Then
                     choice = "Replace"
                     replacement = replaceAll(word)
                 ElseIf Not ignoreAll.Contains(word) AndAlso Not Dictionary.Contains(word) Then
-                    RaiseEvent MisspelledWord(Me, New SpellingEventArgs(word, index, wordIndex))
+                    RaiseEvent MisspelledWord(Me, New SpellingEventArgs(word, index))
                     If ShowDialog Then choice = SpellingForm.Ask(_text, index, word, False, Dictionary.Suggestions(word), replacement)
                 End If
 
@@ -128,7 +117,7 @@ Namespace NetSpell.SpellChecker
                         If choice = "Replace All" Then replaceAll(word) = replacement
                         _text = _text.Remove(index, word.Length).Insert(index, replacement)
                         position = index + replacement.Length
-                        RaiseEvent ReplacedWord(Me, New ReplaceWordEventArgs(word, index, wordIndex, replacement))
+                        RaiseEvent ReplacedWord(Me, New ReplaceWordEventArgs(word, index, replacement))
                     Case "Delete"
                         ' The word goes with the spaces before it (or, at a line's start, after it).
                         Dim space = SpaceBefore.Match(_text, 0, index)
@@ -138,7 +127,7 @@ Namespace NetSpell.SpellChecker
                         Dim removed = _text.Substring(start, length)
                         _text = _text.Remove(start, length)
                         position = start
-                        RaiseEvent DeletedWord(Me, New SpellingEventArgs(removed, start, wordIndex))
+                        RaiseEvent DeletedWord(Me, New SpellingEventArgs(removed, start))
                 End Select
             Loop
             RaiseEvent EndOfText(Me, EventArgs.Empty)

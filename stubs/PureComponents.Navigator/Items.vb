@@ -207,12 +207,6 @@ Namespace PureComponents.Navigator
             _navigator = navigator
         End Sub
 
-        Public Sub AddRange(ByVal groups As IEnumerable(Of Group))
-            For Each g As Group In New List(Of Group)(groups)
-                Add(g)
-            Next
-        End Sub
-
         ''' <summary>Puts a group at newIndex without add or remove events, then reports it and every shifted group.</summary>
         Friend Sub Move(ByVal item As Group, ByVal newIndex As Integer)
             Dim before As New List(Of Group)(Items)
