@@ -277,9 +277,9 @@ Public Class ProjectData ' compileable
 
                 Else
 
-                    ' On this path no DataSet or tables are built and nothing is thrown, so
-                    ' this instance has no data.
+                    ' No DataSet or tables are built, so the caller gets no instance.
                     Show("Could not find " & filepath & ".", "File Not Found", OK, Exclamation)
+                    Throw New IO.FileNotFoundException("Could not find " & filepath & ".", filepath)
 
                 End If
 

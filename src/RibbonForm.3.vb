@@ -168,8 +168,8 @@ Partial Public Class RibbonForm
     Private Sub Navigator1_NodeDragDrop(ByVal e As System.Windows.Forms.DragEventArgs, ByVal oNode As PureComponents.Navigator.Node) Handles Navigator1.NodeDragDrop
         Try
             ' Text or RTF dropped on a node becomes a new child page of that node. The current
-            ' page is saved before the box is cleared and the target selected, so the previous
-            ' page keeps its edits and AddNode builds the child under the drop target.
+            ' page is saved before the target is selected, so the previous page keeps its edits
+            ' and AddNode builds the child under the drop target.
             If (e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf)) Then
                 ' get the text to pass to the grandchild node
                 Dim _text As String = CType(e.Data.GetData(DataFormats.Rtf), String)
@@ -184,8 +184,6 @@ Partial Public Class RibbonForm
                 End If
                 ' save current node info
                 SaveNode(Navigator1.SelectedNode)
-                ' clear the content box
-                ContentBox.Clear()
                 ' select the node we dropped the content on
                 oNode.Select()
                 ' add a grandchild node with the dropped content
@@ -282,8 +280,6 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs)
         ' save the current node info
         SaveNode(Navigator1.SelectedNode)
-        ' clear the content box
-        ContentBox.Clear()
         ' add a node after the selected node; 
         ' new node is a child node of the selected groups root node
         AddNode("New Node", String.Empty, False)
@@ -293,8 +289,6 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs)
         ' save the current node info
         SaveNode(Navigator1.SelectedNode)
-        ' clear the content box
-        ContentBox.Clear()
         ' add a node to the selected node
         AddNode("New Child Node", String.Empty, True)
     End Sub
@@ -360,8 +354,6 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs)
         ' save current node info
         SaveNode(Navigator1.SelectedNode)
-        ' clear the content box
-        ContentBox.Clear()
         ' add new group
         AddGroup("New Section")
     End Sub
@@ -887,8 +879,6 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs) Handles AddGroupRibbonButton.Click
         ' save current node info
         SaveNode(Navigator1.SelectedNode)
-        ' clear the content box
-        ContentBox.Clear()
         ' add new group
         AddGroup("New Section")
     End Sub
@@ -906,8 +896,6 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs) Handles AddNodeRibbonButton.Click
         ' save the current node info
         SaveNode(Navigator1.SelectedNode)
-        ' clear the content box
-        ContentBox.Clear()
         ' add node after the selected node
         AddNode("New Node", String.Empty, False)
     End Sub

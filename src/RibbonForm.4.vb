@@ -460,8 +460,8 @@ Partial Public Class RibbonForm
     End Sub
 
     ''' <summary>
-    ''' Rebuilds the navigator from _projectData. The change flags are cleared first because a
-    ''' freshly loaded tree has no pending edits. With no project data the navigator is left empty
+    ''' Rebuilds the navigator from _projectData. The change flags and the selected item are
+    ''' cleared first because a freshly loaded tree has no pending edits. With no project data the navigator is left empty
     ''' and the split container is not enabled here.
     ''' </summary>
     Private Sub PopulateNavigator()
@@ -474,6 +474,7 @@ Partial Public Class RibbonForm
             Me._groupChanged = False
             Me._nodeChanged = False
             Me._contentChanged = False
+            Me._selectedNode = Nothing
             If Not Me.Navigator1.Groups Is Nothing Then
                 ' Each group's nodes are cleared before the group list itself is cleared.
                 For Each navGroup In Me.Navigator1.Groups
@@ -528,6 +529,9 @@ Partial Public Class RibbonForm
                         Me._selectedNode.Select()
                     End If
                 End If
+                ' Otherwise the open section's first item is selected, as on expanding it: the
+                ' section opened when it was added, before its items were.
+                If Me._selectedNode Is Nothing AndAlso Me.Navigator1.Groups.Count > 0 Then Me.Navigator1_AfterGroupExpand(Me.Navigator1.SelectedGroup)
                 ' The editing area is enabled only after a project has been loaded into the
                 ' navigator.
                 Me.SplitContainer1.Enabled = True

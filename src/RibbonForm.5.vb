@@ -173,6 +173,10 @@ Partial Public Class RibbonForm
                         _mruManager.Add(openFile)
                         _mruManager.Save()
                         _projectData = New ProjectData(openFile)
+                        ' A project made from a template has no file yet, so its first Save asks
+                        ' for a name.
+                        _projectData.FilePath = Nothing
+                        _projectData.FileName = Nothing
 
                         NavRibbonToolbar.Enabled = True
 
@@ -250,9 +254,11 @@ Partial Public Class RibbonForm
     Private Sub CloseProjectData()
         If Not _projectData Is Nothing Then
             If _appChanged Then
-                ' Only Yes saves. No and Cancel both go on to close the project without saving.
+                ' Yes saves and No closes without saving. Cancel, or closing the box, leaves the
+                ' project open as it is.
                 Dim result As DialogResult = MessageBox.Show("Do you want to save the current project first? If you continue without saving, all unsaved changes will be lost", "Save Current Project?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If result = DialogResult.Yes Then SaveProjectData(FileAction.Save)
+                If result = DialogResult.Cancel Then Return
             End If
 
             ' The project is cleared before its reference is dropped. The navigator and editor are
@@ -264,6 +270,7 @@ Partial Public Class RibbonForm
             Navigator1.Groups.Clear()
             ContentBox.Clear()
             _contentChanged = False
+            _nodeChanged = False
             SetChanged(False)
 
             SplitContainer1.Enabled = False
@@ -336,6 +343,10 @@ Partial Public Class RibbonForm
         Try
             If _projectData Is Nothing Then Return
             Dim path As String = ""
+
+            'Force a save as if the file isn't saved already; the template is read from the file
+            If _projectData.FilePath Is Nothing Then SaveProjectData(FileAction.SaveAs)
+            If _projectData.FilePath Is Nothing Then Return
 
             'Export all data of the open project, except meta data
             Dim templateData As New ProjectData(_projectData.FilePath)
@@ -516,6 +527,7 @@ Partial Public Class RibbonForm
             dialog.txtText.Text = newText
 
             If dialog.ShowDialog = DialogResult.OK Then
+                ContentBox.Clear()
                 Dim newGroup As New Group
                 newGroup.Text = dialog.txtText.Text
                 newGroup.Tooltip = dialog.txtTooltip.Text
@@ -566,6 +578,7 @@ Partial Public Class RibbonForm
                 Dim dialog As New NavigatorDialog
                 dialog.Text = "Edit Section"
                 dialog.txtText.Text = oGroup.Text
+                dialog.txtTooltip.Text = oGroup.Tooltip
 
                 If dialog.ShowDialog = DialogResult.OK Then
                     oGroup.Text = dialog.txtText.Text
@@ -780,7 +793,8 @@ Partial Public Class RibbonForm
                     newNode.ContextMenu = NodeMenu
                     newNode.ContextMenuSource = ContextMenuSource.Control
 
-                    'Add a new node
+                    'Add a new node; NodeAdded stores it
+                    _nodeChanged = True
                     If isChild Then
                         ' A child item needs a selected node, and a top-level item needs a
                         ' selected group. Nothing here checks either.

@@ -18,10 +18,12 @@ Public Class NavigatorTests
                    Mouse(Row(main, 3, 99), "click 3 sleep 0.2 key s")
                    Ui.Expect("Edit Section", Sub(f)
                                                  CType(f, NavigatorDialog).txtTooltip.Text = "Loose ends"
-                                                 CType(f, NavigatorDialog).txtText.Text = "Notes"
+                                                 CType(f, NavigatorDialog).txtText.Text = "Draft"
                                                  Ui.Click(f, "OK")
                                              End Sub)
-                   For Each move As String In {"3 s", "3 t", "3 u", "0 d", "0 b"}
+                   ' A caption-only edit keeps the tooltip.
+                   Ui.ExpectCaption("Edit Section", "Notes")
+                   For Each move As String In {"3 s", "3 s", "3 t", "3 u", "0 d", "0 b"}
                        SectionMenu(main, CInt(move.Split(" "c)(0)), move.Split(" "c)(1))
                    Next
                    Assert.Equal("Notes:  | Section3:  | Section2: Item3 | Section1: Item1, Item2 (Item2a)", Projects.Outline(main))
@@ -82,6 +84,8 @@ Public Class NavigatorTests
                    Save(main, file)
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Item1, Item2 (A), Item2a | Section2: Three", Projects.Outline(file))
+        ' Each added item is stored once, with no empty record beside it.
+        Assert.Empty(New ProjectData(file).NodeDataTable.Select("Caption IS NULL"))
     End Sub
 
     <Fact>
@@ -131,14 +135,32 @@ Public Class NavigatorTests
                    DragText(main, 0, 4, Row(main, 0, -1))
                    DragText(main, 0, 2, Row(main, 0, 99))
                    item1.Select()
-                   Dim e As New DragEventArgs(New DataObject("PureComponents.Navigator.Node", item1), 1 Or 32, Row(main, 1, 0).X, Row(main, 1, 0).Y, DragDropEffects.All, DragDropEffects.None)
-                   For Each raise As String In {"OnDragEnter", "OnDragDrop"}
-                       GetType(Navigator).GetMethod(raise, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.Navigator1, {e})
-                   Next
+                   Drop(main, New DataObject("PureComponents.Navigator.Node", item1), 1 Or 32, Row(main, 1, 0))
                    Save(main, file)
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
         Assert.Equal({"Text of", "3", "em", "It", "Text of Item1|Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub CancelledAddsAndTextDroppedOnAnotherItemLeaveTheSelectedItemItsText()
+        Dim file As String = Projects.NewPath("saved.wxp")
+        Ui.Run(Sub(main)
+                   Ui.Expect("Edit Item", "Cancel")
+                   main.AddNodeRibbonButton.PerformClick()
+                   Ui.Expect("Edit Item", "Cancel")
+                   ItemMenu(main.Navigator1.SelectedNode, "Add Child...")
+                   Ui.Expect("Edit Section", "Cancel")
+                   main.AddGroupRibbonButton.PerformClick()
+                   Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
+                   ' Editor text dropped on Item2 moves there as its child.
+                   main.ContentBox.Select(0, 4)
+                   Ui.ExpectCaption("Edit Item", "Dropped")
+                   Drop(main, New DataObject(DataFormats.Rtf, main.ContentBox.SelectedRtf), 1, Row(main, 0, 1))
+                   Save(main, file)
+               End Sub, Projects.Sample("Item1"))
+        Assert.Equal("Section1: Item1, Item2 (Item2a, Dropped) | Section2: Item3", Projects.Outline(file))
+        Assert.Equal({" of Item1", "Text of Item2", "Text"}, PlainTexts(file, "Item1", "Item2", "Dropped"))
     End Sub
 
     <Fact>
@@ -265,6 +287,14 @@ Public Class NavigatorTests
                                                       main.ContentBox.Select(start, length)
                                                       main.ContentBox.DoDragDrop(New DataObject(DataFormats.Rtf, main.ContentBox.SelectedRtf), DragDropEffects.All)
                                                   End Sub)
+    End Sub
+
+    ''' <summary>Raises the navigator's own drag enter and drop of data at a point, with the given key state.</summary>
+    Private Shared Sub Drop(ByVal main As RibbonForm, ByVal data As DataObject, ByVal keyState As Integer, ByVal at As Point)
+        Dim e As New DragEventArgs(data, keyState, at.X, at.Y, DragDropEffects.All, DragDropEffects.None)
+        For Each raise As String In {"OnDragEnter", "OnDragDrop"}
+            GetType(Navigator).GetMethod(raise, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.Navigator1, {e})
+        Next
     End Sub
 
     Private Shared Sub Save(ByVal main As RibbonForm, ByVal file As String)

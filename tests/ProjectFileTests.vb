@@ -14,9 +14,10 @@ Public Class ProjectFileTests
                    Ui.ExpectCaption("Edit Item", "Chapter 1")
                    Ui.MenuClick(main, "New")
                    Assert.Equal("Part One", main.Navigator1.Groups(0).Text)
-                   Assert.Equal("Chapter 1", main.Navigator1.Groups(0).Nodes(0).Text)
+                   Assert.Equal("Chapter 1", main.Navigator1.SelectedNode.Text)
+                   Assert.Equal("", main.ContentBox.Text)
                    Assert.StartsWith("WriterPad - Novel", main.Ribbon1.Text)
-               End Sub)
+               End Sub, Projects.Sample("Item1"))
     End Sub
 
     <Fact>
@@ -48,19 +49,29 @@ Public Class ProjectFileTests
     Public Sub RecentFilesAreKeptBetweenRunsOpenOnClickAndDropOutWhenTheyFail()
         Dim good As String = Projects.Sample()
         Dim bad As String = Projects.Sample()
+        Dim missing As String = Projects.Sample()
         Ui.Run(Sub(main)
+                   Ui.ExpectFile("Open", missing)
+                   Ui.MenuClick(main, "Open", "Open WriterPad Project")
                    Ui.ExpectFile("Open", bad)
                    Ui.MenuClick(main, "Open", "Open WriterPad Project")
                    Ui.ExpectFile("Open", good)
                    Ui.MenuClick(main, "Open", "Open WriterPad Project")
                End Sub)
         File.WriteAllText(bad, "broken")
+        File.Delete(missing)
         Ui.Run(Sub(main)
                    Assert.Equal({MRUManager.GetDisplayName(good, 50), MRUManager.GetDisplayName(bad, 50)}, main.Ribbon1.ApplicationButton.RecentFiles.Take(2))
                    Ui.MenuClick(main, MRUManager.GetDisplayName(good, 50))
                    Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
                    Ui.MenuClick(main, MRUManager.GetDisplayName(bad, 50))
                    Assert.DoesNotContain(MRUManager.GetDisplayName(bad, 50), main.Ribbon1.ApplicationButton.RecentFiles)
+                   ' A file that is gone is said so, and the open project stays.
+                   Ui.Expect("File Not Found", "OK")
+                   Ui.MenuClick(main, MRUManager.GetDisplayName(missing, 50))
+                   Assert.DoesNotContain(MRUManager.GetDisplayName(missing, 50), main.Ribbon1.ApplicationButton.RecentFiles)
+                   Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
+                   Ui.Press(main, "ctrl+s")
                End Sub)
         Ui.Run(Sub(main) Assert.Equal(MRUManager.GetDisplayName(good, 50), main.Ribbon1.ApplicationButton.RecentFiles(0)))
     End Sub
@@ -78,7 +89,11 @@ Public Class ProjectFileTests
                    Ui.MenuClick(main, "New from Template")
                    Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
                    Assert.StartsWith("WriterPad - My Novel", main.Ribbon1.Text)
+                   ' The new project has no file yet: Save asks for one and the template stays.
+                   Ui.ExpectFile("Save As", Projects.NewPath("novel.wxp"))
+                   Ui.Press(main, "ctrl+s")
                End Sub)
+        Assert.Equal("Sample", New ProjectData(template).Title)
     End Sub
 
     <Fact>
@@ -124,6 +139,22 @@ Public Class ProjectFileTests
         Assert.Equal({Date.MinValue, Date.MinValue}, {data.Created, data.Updated})
         Assert.Equal(Projects.Outline(project), Projects.Outline(template))
         Assert.Equal("Sample", New ProjectData(project).Title)
+        ' A project never saved is saved first; Cancel there writes nothing.
+        Dim saved As String = Projects.NewPath("new.wxp")
+        template = Projects.NewPath("new.wxt")
+        Ui.Run(Sub(main)
+                   Ui.Expect("Project", "OK")
+                   Ui.Expect("Edit Section", "OK")
+                   Ui.Expect("Edit Item", "OK")
+                   Ui.MenuClick(main, "New")
+                   Ui.Expect("Save As", "Cancel")
+                   Ui.MenuClick(main, "Save As", "Save as Template")
+                   Ui.ExpectFile("Save As", saved)
+                   Ui.ExpectFile("Save As", template)
+                   Ui.MenuClick(main, "Save As", "Save as Template")
+               End Sub)
+        Assert.Equal("Section1: Item1", Projects.Outline(saved))
+        Assert.Equal("Section1: Item1", Projects.Outline(template))
     End Sub
 
     <Fact>
@@ -157,12 +188,17 @@ Public Class ProjectFileTests
         File.WriteAllText(txt, "Plain notes")
         Dim rtf As String = Projects.NewPath("notes.rtf")
         File.WriteAllText(rtf, "{\rtf1\ansi Rich {\b bold} notes\par}")
+        Dim saved As String = Projects.NewPath("notes.wxp")
         Ui.Run(Sub(main)
+                   Ui.MenuClick(main, "Close")
                    Ui.ExpectFile("Open", txt)
                    Ui.MenuClick(main, "Open", "Open Text File")
                    Assert.Equal("Section1: Item1", Projects.Outline(main))
                    Assert.Equal("Plain notes", main.ContentBox.Text)
-               End Sub)
+                   Ui.ExpectFile("Save As", saved)
+                   Ui.MenuClick(main, "Save")
+               End Sub, Projects.Sample("Item1"))
+        Assert.Equal("Plain notes", TextOf(New ProjectData(saved).Groups(0).Nodes(0)))
         Ui.Run(Sub(main)
                    Ui.ExpectFile("Open", rtf)
                    Ui.Expect("Edit Item", "OK")
@@ -182,6 +218,11 @@ Public Class ProjectFileTests
         For Each answer As String In {"Yes", "No"}
             Ui.Run(Sub(main)
                        main.ContentBox.AppendText(" " & answer)
+                       ' Cancel keeps the project open with its changes.
+                       Ui.Expect("Save Current Project?", "Cancel")
+                       Ui.MenuClick(main, "Close")
+                       Assert.EndsWith(answer, main.ContentBox.Text.TrimEnd())
+                       Assert.EndsWith("*", main.Ribbon1.Text)
                        Ui.Expect("Save Current Project?", answer)
                        If answer = "Yes" Then Ui.MenuClick(main, "Close") Else Ui.Press(main, "ctrl+w")
                        Assert.Equal(0, main.Navigator1.Groups.Count)
