@@ -73,7 +73,8 @@ Public Class FindReplaceDialog
         _searchText = txtFind.Text
         _main.SearchText = _searchText
         Me.Replace()
-        ' After replacing, Find moves on from the stored group, node and text starts.
+        ' After replacing, Find moves on from the stored group and node, past the replaced text.
+        _textStart = -1
         Me.Find()
     End Sub
 
@@ -118,10 +119,10 @@ Public Class FindReplaceDialog
 
     Private Function Find() As Integer
         If _groupStart = -1 Then
-            _groupStart = _main.Navigator1.SelectedGroup.Index
+            _groupStart = _main.Navigator1.SelectedNode.Group.Index
         End If
         If _nodeStart = -1 Then
-            _nodeStart = _main.Navigator1.SelectedNode.Index
+            _nodeStart = NodesInOrder(_main.Navigator1.SelectedNode.Group.Nodes).IndexOf(_main.Navigator1.SelectedNode)
         End If
         If _textStart = -1 Then
             _textStart = _main.ContentBox.SelectionStart + _main.ContentBox.SelectionLength
@@ -129,10 +130,11 @@ Public Class FindReplaceDialog
 
         Dim i, j As Integer
         For i = _groupStart To _main.Navigator1.Groups.Count - 1
-            For j = _nodeStart To _main.Navigator1.Groups(i).Nodes.Count - 1
+            Dim nodes As List(Of PureComponents.Navigator.Node) = NodesInOrder(_main.Navigator1.Groups(i).Nodes)
+            For j = _nodeStart To nodes.Count - 1
                 ' Each node is selected before the search, because the search always runs on
                 ' ContentBox.
-                _main.Navigator1.Groups(i).Nodes(j).Select()
+                nodes(j).Select()
                 _findPosition = _main.ContentBox.Find(_searchText, _textStart, _main.ContentBox.TextLength, _findOptions)
                 If _findPosition > -1 Then
                     Exit For
@@ -170,6 +172,18 @@ Public Class FindReplaceDialog
     End Function
 
     ''' <summary>
+    ''' The nodes with all their descendants in the navigator's order, each parent before its children.
+    ''' </summary>
+    Private Function NodesInOrder(ByVal oNodes As PureComponents.Navigator.NodeCollection) As List(Of PureComponents.Navigator.Node)
+        Dim list As New List(Of PureComponents.Navigator.Node)
+        For Each oNode As PureComponents.Navigator.Node In oNodes
+            list.Add(oNode)
+            list.AddRange(NodesInOrder(oNode.Nodes))
+        Next
+        Return list
+    End Function
+
+    ''' <summary>
     ''' An empty replacement text does nothing. The current selection is replaced when it equals the
     ''' search text; otherwise the next match is found and replaced. Returns 0 after replacing the
     ''' selection, -1 when no match remains, and otherwise the Integer default of 0.
@@ -199,6 +213,7 @@ Public Class FindReplaceDialog
             Me.Find()
             While _findPosition > -1
                 Me.Replace()
+                _textStart = -1
                 Me.Find()
                 count += 1
             End While

@@ -154,12 +154,12 @@ Public Class EditorTests
                    Dim dialog As FindReplaceDialog = Finder()
                    dialog.txtFind.Text = "Item"
                    Dim found As New List(Of String)
-                   For i As Integer = 1 To 3
+                   Ui.Expect("End of Document", "OK")
+                   For i As Integer = 1 To 4
                        dialog.btnFind.PerformClick()
                        found.Add(main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
                    Next
-                   Assert.Equal({"Item1:Item", "Item2:Item", "Item3:Item"}, found)
-                   Ui.Expect("End of Document", "OK")
+                   Assert.Equal({"Item1:Item", "Item2:Item", "Item2a:Item", "Item3:Item"}, found)
                    dialog.btnFind.PerformClick()
                    Assert.True(dialog.IsDisposed)
                    main.FindRibbonButtonGroupItem.PerformClick()
@@ -188,7 +188,7 @@ Public Class EditorTests
                    main.ReplaceRibbonButtonGroupItem.PerformClick()
                    Dim dialog As FindReplaceDialog = Finder()
                    dialog.txtFind.Text = "Item"
-                   dialog.txtReplace.Text = "Entry"
+                   dialog.txtReplace.Text = "Items"
                    dialog.btnFind.PerformClick()
                    dialog.btnReplace.PerformClick()
                    Assert.Equal("Item2:Item", main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
@@ -198,7 +198,7 @@ Public Class EditorTests
                    Assert.Equal("Item", dialog.txtFind.Text)
                    Assert.Equal("Text of Item2", main.ContentBox.Text.TrimEnd())
                    dialog.txtFind.Text = "Text"
-                   dialog.txtReplace.Text = "Body"
+                   dialog.txtReplace.Text = "Texts"
                    Dim message As String = ""
                    Ui.Expect("End of Document", "OK")
                    Ui.Expect("Replace All", Sub(f)
@@ -206,10 +206,21 @@ Public Class EditorTests
                                                 Ui.Click(f, "OK")
                                             End Sub)
                    dialog.btnReplaceAll.PerformClick()
-                   Assert.Equal("3 occurances of 'Text' replaced.", message)
+                   Assert.Equal("4 occurances of 'Text' replaced.", message)
                    main.Navigator1.Groups(0).Nodes(0).Select()
-                   Assert.Equal("Body of Entry1", main.ContentBox.Text.TrimEnd())
+                   Assert.Equal("Texts of Items1", main.ContentBox.Text.TrimEnd())
                End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub FindCarriesOnFromTheSelectedChildItem()
+        Ui.Run(Sub(main)
+                   main.FindRibbonButtonGroupItem.PerformClick()
+                   Dim dialog As FindReplaceDialog = Finder()
+                   dialog.txtFind.Text = "Item"
+                   dialog.btnFind.PerformClick()
+                   Assert.Equal("Item2a:Item", main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
+               End Sub, Projects.Sample("Item2a"))
     End Sub
 
     <Fact>
