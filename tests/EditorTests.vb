@@ -55,17 +55,28 @@ Public Class EditorTests
                    Press(box, "Right Right Right Right")
                    Assert.Equal({False, True}, {main.BoldRibbonButtonGroupItem.Selected, main.ItalicRibbonButtonGroupItem.Selected})
                    box.Select(0, 4)
-                   Ui.Expect("Font", Sub(f)
-                                         Dim size As ListBox = Ui.Controls(f).OfType(Of ListBox)().First(Function(l) l.Text = "12")
-                                         size.SelectedIndex = size.FindStringExact("20")
-                                         Ui.Click(f, "OK")
-                                     End Sub)
+                   ExpectFontSize("20")
                    main.FontRibbonButton.PerformClick()
                    Assert.True(box.SelectionFont.Bold AndAlso box.SelectionFont.Size = 20)
                    box.Select(2, 0)
                    Press(box, "ctrl+t")
                    Assert.StartsWith("Txet of Item1", box.Text)
                End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub AFontPickedInTheFontDialogIsMarkedKeptAcrossItemsAndSaved()
+        Dim file As String = Projects.Sample("Item1")
+        Ui.Run(Sub(main)
+                   main.ContentBox.Select(0, 4)
+                   ExpectFontSize("20")
+                   main.FontRibbonButton.PerformClick()
+                   Assert.EndsWith("*", main.Ribbon1.Text)
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Press(main.ContentBox, "ctrl+s")
+               End Sub, file)
+        Assert.Contains("\fs40 Text", CStr(New ProjectData(file).NodeDataTable.Select("Caption = 'Item1'")(0)("Content")))
     End Sub
 
     <Fact>
@@ -113,12 +124,19 @@ Public Class EditorTests
                    Assert.False(main.UndoRibbonButton.Enabled OrElse main.RedoRibbonButton.Enabled)
                    box.Select(box.TextLength, 0)
                    Press(box, "space m o r e")
+                   ' "mor" on screen, clear of the caret.
+                   Dim m As Point = box.GetPositionFromCharIndex(14)
+                   Dim more As Rectangle = Rectangle.FromLTRB(m.X, m.Y, box.GetPositionFromCharIndex(17).X, m.Y + box.Font.Height)
+                   Dim typed As Byte() = Shown(box, more)
                    Assert.True(main.UndoRibbonButton.Enabled AndAlso Not main.RedoRibbonButton.Enabled)
                    main.UndoRibbonButton.PerformClick()
                    Assert.Equal("Text of Item1", box.Text)
+                   Assert.NotEqual(typed, Shown(box, more))
                    Assert.True(main.RedoRibbonButton.Enabled)
                    main.RedoRibbonButton.PerformClick()
                    Assert.Equal("Text of Item1 more", box.Text)
+                   ' The screen shows the redone words at once.
+                   Assert.Equal(typed, Shown(box, more))
                End Sub, Projects.Sample("Item1"))
     End Sub
 
@@ -183,6 +201,15 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub FindingNothingShowsTheEndOfDocumentMessage()
+        Ui.Run(Sub(main)
+                   main.FindRibbonButtonGroupItem.PerformClick()
+                   Ui.Expect("End of Document", "OK")
+                   Finder().btnFind.PerformClick()
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
     Public Sub ReplaceMovesOnToTheNextMatchAndReplaceAllCountsItsReplacements()
         Ui.Run(Sub(main)
                    main.ReplaceRibbonButtonGroupItem.PerformClick()
@@ -241,6 +268,29 @@ Public Class EditorTests
         box.Focus()
         Ui.Press(box.FindForm(), names)
     End Sub
+
+    ''' <summary>
+    ''' Queues the answer to the Font dialog: the size picked, then OK.
+    ''' </summary>
+    Private Shared Sub ExpectFontSize(ByVal size As String)
+        Ui.Expect("Font", Sub(f)
+                              Dim sizes As ListBox = Ui.Controls(f).OfType(Of ListBox)().First(Function(l) l.Text = "12")
+                              sizes.SelectedIndex = sizes.FindStringExact(size)
+                              Ui.Click(f, "OK")
+                          End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The part of the box at area (in its client coordinates) as the screen shows it, as PNG.
+    ''' </summary>
+    Private Shared Function Shown(ByVal box As Control, ByVal area As Rectangle) As Byte()
+        System.Windows.Forms.Application.DoEvents()
+        Using shot As New Bitmap(area.Width, area.Height), g As Graphics = Graphics.FromImage(shot), png As New MemoryStream()
+            g.CopyFromScreen(box.PointToScreen(area.Location), Point.Empty, area.Size)
+            shot.Save(png, Imaging.ImageFormat.Png)
+            Return png.ToArray()
+        End Using
+    End Function
 
     ''' <summary>
     ''' The Find / Replace dialog last opened.

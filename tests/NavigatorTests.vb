@@ -109,9 +109,9 @@ Public Class NavigatorTests
     End Sub
 
     ''' <summary>
-    ''' The mouse drags through Mono's drag and drop. Mono's editor drags no selection
-    ''' (EnableAutoDragDrop), so its drag is started as Windows' editor does once the button is down;
-    ''' Mono reports no keys in a drag, so the Alt copy goes through the navigator's own drop.
+    ''' The mouse drags through Mono's drag and drop, the editor's selection included (the drop on
+    ''' Item3 is on the selected item). Mono reports no keys in a drag, so the Alt copy goes through
+    ''' the navigator's own drop.
     ''' </summary>
     <Fact>
     Public Sub DraggedTextMakesItemsAndDraggedItemsMoveOrCopy()
@@ -211,10 +211,9 @@ Public Class NavigatorTests
         Assert.Equal({"Text of Item1 edited", "Item1", "Item1"}, PlainTexts(file, "Item1", "Part", "Whole"))
     End Sub
 
-    ''' <summary>Moves the pointer to p and runs xdotool's actions there, while the window handles them and whileRunning runs.</summary>
-    Private Shared Sub Mouse(ByVal p As Point, ByVal actions As String, Optional ByVal whileRunning As Action = Nothing)
+    ''' <summary>Moves the pointer to p and runs xdotool's actions there, while the window handles them.</summary>
+    Private Shared Sub Mouse(ByVal p As Point, ByVal actions As String)
         Dim xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} {2}", p.X, p.Y, actions)) With {.UseShellExecute = False})
-        If whileRunning IsNot Nothing Then whileRunning()
         ' The window handles the actions while they run, and what they sent last after.
         Do
             System.Windows.Forms.Application.DoEvents()
@@ -252,19 +251,17 @@ Public Class NavigatorTests
         Return menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text.Replace("&", "") = text)
     End Function
 
-    ''' <summary>Drags with the left button from one point to another; start begins a drag once the button is down.</summary>
-    Private Shared Sub Drag(ByVal from As Point, ByVal [to] As Point, Optional ByVal start As Action = Nothing)
+    ''' <summary>Drags with the left button from one point to another.</summary>
+    Private Shared Sub Drag(ByVal from As Point, ByVal [to] As Point)
         Mouse(from, "mousedown 1")
-        Mouse(New Point(from.X, from.Y + 8), String.Format("sleep 0.3 mousemove {0} {1} sleep 0.3 mousemove {0} {2} sleep 0.3 mouseup 1", [to].X, [to].Y, [to].Y + 1), start)
+        Mouse(New Point(from.X, from.Y + 8), String.Format("sleep 0.3 mousemove {0} {1} sleep 0.3 mousemove {0} {2} sleep 0.3 mouseup 1", [to].X, [to].Y, [to].Y + 1))
     End Sub
 
-    ''' <summary>Drags the editor's text at start, length (as RTF, the way the editor offers it) to a point.</summary>
+    ''' <summary>Selects the editor's text at start, length and drags it with the mouse to a point.</summary>
     Private Shared Sub DragText(ByVal main As RibbonForm, ByVal start As Integer, ByVal length As Integer, ByVal [to] As Point)
+        main.ContentBox.Select(start, length)
         Dim from As Point = main.ContentBox.PointToScreen(main.ContentBox.GetPositionFromCharIndex(start + 1))
-        Drag(New Point(from.X, from.Y + 5), [to], Sub()
-                                                      main.ContentBox.Select(start, length)
-                                                      main.ContentBox.DoDragDrop(New DataObject(DataFormats.Rtf, main.ContentBox.SelectedRtf), DragDropEffects.All)
-                                                  End Sub)
+        Drag(New Point(from.X, from.Y + 5), [to])
     End Sub
 
     Private Shared Sub Save(ByVal main As RibbonForm, ByVal file As String)
