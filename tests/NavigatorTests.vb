@@ -135,7 +135,10 @@ Public Class NavigatorTests
                    DragText(main, 0, 4, Row(main, 0, -1))
                    DragText(main, 0, 2, Row(main, 0, 99))
                    item1.Select()
-                   Drop(main, New DataObject("PureComponents.Navigator.Node", item1), 1 Or 32, Row(main, 1, 0))
+                   Dim e As New DragEventArgs(New DataObject("PureComponents.Navigator.Node", item1), 1 Or 32, Row(main, 1, 0).X, Row(main, 1, 0).Y, DragDropEffects.All, DragDropEffects.None)
+                   For Each raise As String In {"OnDragEnter", "OnDragDrop"}
+                       GetType(Navigator).GetMethod(raise, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.Navigator1, {e})
+                   Next
                    Save(main, file)
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
@@ -153,10 +156,9 @@ Public Class NavigatorTests
                    Ui.Expect("Edit Section", "Cancel")
                    main.AddGroupRibbonButton.PerformClick()
                    Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
-                   ' Editor text dropped on Item2 moves there as its child.
-                   main.ContentBox.Select(0, 4)
+                   ' Editor text dragged onto Item2 moves there as its child.
                    Ui.ExpectCaption("Edit Item", "Dropped")
-                   Drop(main, New DataObject(DataFormats.Rtf, main.ContentBox.SelectedRtf), 1, Row(main, 0, 1))
+                   DragText(main, 0, 4, Row(main, 0, 1))
                    Save(main, file)
                End Sub, Projects.Sample("Item1"))
         Assert.Equal("Section1: Item1, Item2 (Item2a, Dropped) | Section2: Item3", Projects.Outline(file))
@@ -284,14 +286,6 @@ Public Class NavigatorTests
         main.ContentBox.Select(start, length)
         Dim from As Point = main.ContentBox.PointToScreen(main.ContentBox.GetPositionFromCharIndex(start + 1))
         Drag(New Point(from.X, from.Y + 5), [to])
-    End Sub
-
-    ''' <summary>Raises the navigator's own drag enter and drop of data at a point, with the given key state.</summary>
-    Private Shared Sub Drop(ByVal main As RibbonForm, ByVal data As DataObject, ByVal keyState As Integer, ByVal at As Point)
-        Dim e As New DragEventArgs(data, keyState, at.X, at.Y, DragDropEffects.All, DragDropEffects.None)
-        For Each raise As String In {"OnDragEnter", "OnDragDrop"}
-            GetType(Navigator).GetMethod(raise, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.Navigator1, {e})
-        Next
     End Sub
 
     Private Shared Sub Save(ByVal main As RibbonForm, ByVal file As String)
