@@ -461,8 +461,8 @@ Partial Public Class RibbonForm
 
     ''' <summary>
     ''' Rebuilds the navigator from _projectData. The change flags and the selected item are
-    ''' cleared first because a freshly loaded tree has no pending edits. With no project data the navigator is left empty
-    ''' and the split container is not enabled here.
+    ''' cleared first because a freshly loaded tree has no pending edits. With no project data the
+    ''' navigator is left empty and the split container is not enabled here.
     ''' </summary>
     Private Sub PopulateNavigator()
         Try
