@@ -235,18 +235,37 @@ Public Class ProjectFileTests
                    Ui.Press(main, "ctrl+q")
                    Assert.True(main.IsDisposed)
                End Sub)
-        ' Closing the window asks too: Cancel keeps it open, No closes it without saving.
+        ' Closing the window by its close button asks too: Cancel keeps it open, No closes it without
+        ' saving.
         Ui.Run(Sub(main)
                    Assert.Equal({options(0), bounds}, {main.Navigator1.Theme, main.Bounds})
+                   Dim close As PureComponents.ActionSet.RibbonUI.RibbonButton = main.Ribbon1.Controls("CloseButton")
                    main.ContentBox.AppendText(" lost")
                    Ui.Expect("Save Project", "Cancel")
-                   main.Close()
+                   close.PerformClick()
                    Assert.False(main.IsDisposed)
                    Ui.Expect("Save Project", "No")
-                   main.Close()
+                   close.PerformClick()
                    Assert.True(main.IsDisposed)
                End Sub, project)
         Assert.Equal("Text of Item1 kept", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
+    End Sub
+
+    <Fact>
+    Public Sub DraggingTheCornerGripResizesTheWindowAndExitKeepsTheSize()
+        Dim size As Size
+        Ui.Run(Sub(main)
+                   size = main.Size
+                   ' The left button pressed on the grip at the status bar's right end, moved and let go.
+                   Dim grip As New Point(main.Ribbon1.Width - 5, main.Ribbon1.Height - 5)
+                   For Each [step] As String In {"OnMouseDown", "OnMouseMove", "OnMouseUp"}
+                       Dim p As Point = If([step] = "OnMouseDown", grip, grip + New Size(60, 40))
+                       GetType(Control).GetMethod([step], Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.Ribbon1, {New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)})
+                   Next
+                   Assert.Equal(size + New Size(60, 40), main.Size)
+                   Ui.MenuClick(main, "Exit")
+               End Sub)
+        Assert.Equal(size + New Size(60, 40), Global.WriterPad.My.Settings.MainFormSize)
     End Sub
 
     <Fact>

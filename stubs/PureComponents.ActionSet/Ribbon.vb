@@ -32,8 +32,10 @@ Namespace PureComponents.ActionSet.RibbonUI
     End Class
 
     ''' <summary>
-    ''' Fills a borderless form with its chrome: a caption (application button, Text, help button; dragging it
-    ''' moves the form), the strip of Tabs, the selected tab, the ClientContainer below it and a status bar.
+    ''' Fills a borderless form with its chrome: a caption (application button, Text, help, minimize,
+    ''' maximize/restore and close buttons; dragging it moves the form, a double-click maximizes or restores it),
+    ''' the strip of Tabs, the selected tab, the ClientContainer below it and a status bar whose grip at its right
+    ''' end resizes the form.
     ''' </summary>
     ''' <remarks>
     ''' Menus are ordinary ContextMenuStrips rebuilt each time they open: ApplicationButton.PerformClick() opens
@@ -44,10 +46,14 @@ Namespace PureComponents.ActionSet.RibbonUI
         Inherits RibbonControl
 
         Private Const CaptionHeight As Integer = 26, TabHeight As Integer = 23, StatusHeight As Integer = 22
-        Private ReadOnly _helpButton As New RibbonButton()
+        Private ReadOnly _captionButtons() As RibbonButton
         Private _selected As Integer
         Private _dragFrom As Point
         Private _dragging As Boolean
+        ''' <summary>The form's bounds before the maximize button filled the screen with it; Empty otherwise.</summary>
+        Private _restoreBounds As Rectangle
+        ''' <summary>The form's size when a press on the grip started resizing it; Empty otherwise.</summary>
+        Private _sizeFrom As Size
 
         Public Event RibbonApplicationMenuItemClick(ByVal sender As Object, ByVal e As RibbonMenuItemEventArgs)
         Public Event RibbonApplicationMenuRecentFileClick(ByVal sender As Object, ByVal e As RibbonRecentFileClickEventArgs)
@@ -66,13 +72,37 @@ Namespace PureComponents.ActionSet.RibbonUI
             ApplicationButton.BackColor = Theme.Border
             ApplicationButton.ContextMenuStrip = New ContextMenuStrip() With {.ShowItemToolTips = True}
             AddHandler ApplicationButton.ContextMenuStrip.Opening, AddressOf BuildApplicationMenu
-            _helpButton.Name = "HelpButton"
-            _helpButton.Text = "?"
-            _helpButton.ScreenTip = New ActionScreenTip() With {.Text = "Help"}
-            AddHandler _helpButton.Click, Sub() RaiseEvent HelpButtonClick(Me, EventArgs.Empty)
+            _captionButtons = {CaptionButton("HelpButton", "?", "Help", Sub() RaiseEvent HelpButtonClick(Me, EventArgs.Empty)),
+                               CaptionButton("MinimizeButton", "_", "Minimize", Sub() FindForm().WindowState = FormWindowState.Minimized),
+                               CaptionButton("MaximizeButton", "□", "Maximize or Restore", AddressOf MaximizeOrRestore),
+                               CaptionButton("CloseButton", "×", "Close", Sub() FindForm().Close())}
             Controls.Add(ApplicationButton)
-            Controls.Add(_helpButton)
+            Controls.AddRange(_captionButtons)
         End Sub
+
+        ''' <summary>A button of the caption's right end, raising click.</summary>
+        Private Function CaptionButton(ByVal name As String, ByVal text As String, ByVal tip As String, ByVal click As Action) As RibbonButton
+            Dim button As New RibbonButton() With {.Name = name, .Text = text, .ScreenTip = New ActionScreenTip() With {.Text = tip}}
+            AddHandler button.Click, Sub() click()
+            Return button
+        End Function
+
+        ''' <summary>Fills the screen's working area with the form, or gives it back the bounds it had. Mono reads
+        ''' a maximized borderless form's WindowState back as Normal and then restores nothing, so no WindowState.</summary>
+        Private Sub MaximizeOrRestore()
+            Dim form As Form = FindForm()
+            If _restoreBounds.IsEmpty Then
+                _restoreBounds = form.Bounds
+                form.Bounds = Screen.FromControl(form).WorkingArea
+            Else
+                form.Bounds = _restoreBounds
+                _restoreBounds = Rectangle.Empty
+            End If
+        End Sub
+
+        Private Function GripBounds() As Rectangle
+            Return New Rectangle(Width - 16, Height - 16, 16, 16)
+        End Function
 
         Public ReadOnly Property ApplicationButton As New RibbonApplicationButton()
         Public ReadOnly Property Tabs As New List(Of RibbonTab)
@@ -113,7 +143,9 @@ Namespace PureComponents.ActionSet.RibbonUI
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
             MyBase.OnLayout(e)
             ApplicationButton.SetBounds(3, 2, 50, CaptionHeight - 4)
-            _helpButton.SetBounds(Width - 26, 3, 22, CaptionHeight - 6)
+            For i As Integer = 0 To _captionButtons.Length - 1
+                _captionButtons(i).SetBounds(Width - 26 * (_captionButtons.Length - i), 3, 22, CaptionHeight - 6)
+            Next
             Dim top As Integer = CaptionHeight + TabHeight, area As Integer = 0
             For Each tab As RibbonTab In Tabs
                 For Each c As Control In tab.Controls
@@ -149,10 +181,12 @@ Namespace PureComponents.ActionSet.RibbonUI
             End Using
             status.Inflate(-6, 0)
             TextRenderer.DrawText(g, StatusBar.Text, Theme.TextFont, status, Color.White, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+            ControlPaint.DrawSizeGrip(g, Theme.Dark, GripBounds())
             MyBase.OnPaint(e)
         End Sub
 
-        ''' <summary>A click on a tab header selects that tab; a press elsewhere on the caption starts moving the form.</summary>
+        ''' <summary>A click on a tab header selects that tab; a press elsewhere on the caption starts moving the form,
+        ''' one on the grip resizing it.</summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             For i As Integer = 0 To Tabs.Count - 1
@@ -165,17 +199,25 @@ Namespace PureComponents.ActionSet.RibbonUI
             Next
             _dragging = (e.Button = MouseButtons.Left AndAlso e.Y < CaptionHeight)
             _dragFrom = e.Location
+            _sizeFrom = If(e.Button = MouseButtons.Left AndAlso GripBounds().Contains(e.Location), FindForm().Size, Size.Empty)
         End Sub
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             Dim form As Form = FindForm()
             If _dragging AndAlso form IsNot Nothing Then form.Location += New Size(e.X - _dragFrom.X, e.Y - _dragFrom.Y)
+            If Not _sizeFrom.IsEmpty Then form.Size = _sizeFrom + New Size(e.X - _dragFrom.X, e.Y - _dragFrom.Y)
         End Sub
 
         Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
             MyBase.OnMouseUp(e)
             _dragging = False
+            _sizeFrom = Size.Empty
+        End Sub
+
+        Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            If e.Y < CaptionHeight Then MaximizeOrRestore()
         End Sub
 
         ''' <summary>Shows the new text in the caption and as the form's title.</summary>
