@@ -303,8 +303,7 @@ Partial Public Class RibbonForm
                 Me.AddNode("New Node", droppedText, False)
             ElseIf e.Data.GetDataPresent("PureComponents.Navigator.Node") Then
                 Dim draggedNode As PureComponents.Navigator.Node = CType(e.Data.GetData("PureComponents.Navigator.Node"), PureComponents.Navigator.Node)
-                draggedNode.Remove()
-                Me.Navigator1.SelectedGroup.Nodes.Add(draggedNode)
+                Me.MoveNode(draggedNode, Me.Navigator1.SelectedGroup, Nothing)
             End If
         Else
             _dragDropHandled = False

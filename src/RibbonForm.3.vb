@@ -280,9 +280,9 @@ Partial Public Class RibbonForm
         ByVal e As System.EventArgs)
         ' save the current node info
         SaveNode(Navigator1.SelectedNode)
-        ' add a node after the selected node; 
-        ' new node is a child node of the selected groups root node
-        AddNode("New Node", String.Empty, False)
+        ' add a node at the end of the right-clicked group (the selected one when the
+        ' navigator's empty area was right-clicked)
+        AddNode(_clickedGroup, "New Node", String.Empty)
     End Sub
 
     Private Sub AddChildNodeMenuItem_Click(ByVal sender As Object, _
@@ -620,7 +620,7 @@ Partial Public Class RibbonForm
 
     ''' <summary>
     ''' With a selection the selected text is replaced by an empty string. Without one, the
-    ''' character after the caret is removed by rewriting Text, and at the end of the text nothing
+    ''' character after the caret is selected and removed, and at the end of the text nothing
     ''' happens.
     ''' </summary>
     Private Sub DeleteRibbonButtonGroupItem_Click(ByVal sender As Object, _
@@ -631,7 +631,8 @@ Partial Public Class RibbonForm
             ContentBox.SelectedText = ContentBox.SelectedText.Remove(0, ContentBox.SelectedText.Length)
         ElseIf ContentBox.SelectionStart < ContentBox.Text.Length Then
             ' remove the next character
-            ContentBox.Text = ContentBox.Text.Remove(ContentBox.SelectionStart, 1)
+            ContentBox.Select(ContentBox.SelectionStart, 1)
+            ContentBox.SelectedText = ""
         End If
     End Sub
 

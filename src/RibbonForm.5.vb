@@ -273,6 +273,10 @@ Partial Public Class RibbonForm
             _nodeChanged = False
             SetChanged(False)
 
+            ' Under Mono the form hands the focus back after the save question to the editor, which
+            ' is disabled by then and takes none, and no key reaches the form; focused before it
+            ' is disabled, the editor keeps the focus and its keys reach the form's KeyPreview.
+            Focus()
             SplitContainer1.Enabled = False
         End If
 

@@ -168,7 +168,10 @@ Partial Public Class RibbonForm
             Me.LoadProjectData(FileAction.New, "")
             _nodeChanged = True
         Else
+            Dim selectedNode As Node = Me.Navigator1.SelectedNode
             Me.AddNode("Imported File", "", False)
+            ' Cancel in the item dialog adds no item, and the selected one keeps its text.
+            If Me.Navigator1.SelectedNode Is selectedNode Then Exit Sub
         End If
         ' Extension matching is case-sensitive. A name ending in neither ".txt" nor ".rtf" loads
         ' nothing, yet the content is still marked as changed.
@@ -375,7 +378,7 @@ Public Class RichTextBoxAdvanced
 
     Public Sub ChangeStyle(ByVal style As FontStyle)
         Dim multiselect As Boolean = True
-        If SelectionLength > 1 And SelectionFont IsNot Nothing Then
+        If SelectionLength > 1 Then
             Dim oRTB As New RichTextBox
             Dim tempStart As Integer = Me.SelectionStart
             Dim tempLength As Integer = Me.SelectionLength

@@ -29,8 +29,14 @@ Public Class EditorTests
                    Ui.Expect("Paste Over?", "No")
                    main.PasteRibbonButton.PerformClick()
                    Assert.Equal("Item1 of Item1.", box.Text.TrimEnd())
+                   box.Select(0, 5)
+                   box.SelectionFont = New Font(box.SelectionFont, FontStyle.Bold)
                    box.Select(9, 0)
                    main.DeleteRibbonButtonGroupItem.PerformClick()
+                   ' Only the next character goes: the caret stays and the rest keeps its bold.
+                   Assert.Equal(9, box.SelectionStart)
+                   box.Select(0, 5)
+                   Assert.True(box.SelectionFont.Bold)
                    box.Select(0, 6)
                    main.DeleteRibbonButtonGroupItem.PerformClick()
                    Assert.Equal("of tem1.", box.Text.TrimEnd())
@@ -58,6 +64,11 @@ Public Class EditorTests
                    ExpectFontSize("20")
                    main.FontRibbonButton.PerformClick()
                    Assert.True(box.SelectionFont.Bold AndAlso box.SelectionFont.Size = 20)
+                   ' Bold on "t o" (bold, plain, italic) goes through each character, the bold "t" first.
+                   box.Select(3, 3)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   box.Select(3, 1)
+                   Assert.False(box.SelectionFont.Bold)
                    box.Select(2, 0)
                    Press(box, "ctrl+t")
                    Assert.StartsWith("Txet of Item1", box.Text)
@@ -137,6 +148,15 @@ Public Class EditorTests
                    Assert.Equal("Text of Item1 more", box.Text)
                    ' The screen shows the redone words at once.
                    Assert.Equal(typed, Shown(box, more))
+                   Press(box, "ctrl+z")
+                   Assert.Equal("Text of Item1", box.Text)
+                   Assert.NotEqual(typed, Shown(box, more))
+                   ' Another item starts with nothing to undo.
+                   Press(box, "space m o r e")
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   Assert.False(main.UndoRibbonButton.Enabled)
+                   Press(box, "ctrl+z")
+                   Assert.Equal("Text of Item2", box.Text.TrimEnd())
                End Sub, Projects.Sample("Item1"))
     End Sub
 
@@ -163,6 +183,40 @@ Public Class EditorTests
         Finally
             If File.Exists(userFile) Then File.WriteAllLines(userFile, File.ReadAllLines(userFile).Where(Function(l) l <> "qzxvbn"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub SpellCheckGoesOnWithTheCaretAtTheEnd()
+        Ui.Run(Sub(main)
+                   main.ContentBox.Text = "We writte teh wrold"
+                   ' Shown again from its saved RTF, which ends in an empty line.
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Press(main.ContentBox, "ctrl+End")
+                   For i As Integer = 1 To 3
+                       Ui.Expect("Spell Check", "Replace")
+                   Next
+                   main.SpellCheckRibbonButton.PerformClick()
+                   Assert.Equal("We write the world", main.ContentBox.Text.TrimEnd())
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub FindFromTheBeginningFindsTheShownItemAfterAClickBelowItsText()
+        Ui.Run(Sub(main)
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   main.ContentBox.Select(5, 2)
+                   Dim below As Point = main.ContentBox.PointToScreen(New Point(60, 60))
+                   Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} click 1", below.X, below.Y)) With {.UseShellExecute = False}).WaitForExit()
+                   System.Windows.Forms.Application.DoEvents()
+                   Press(main.ContentBox, "ctrl+f")
+                   Dim dialog As FindReplaceDialog = Finder()
+                   dialog.txtFind.Text = "Text"
+                   dialog.chkBeginning.Checked = True
+                   dialog.btnFind.PerformClick()
+                   Assert.Equal("Item1:Text", main.Navigator1.SelectedNode.Text & ":" & main.ContentBox.SelectedText)
+               End Sub, Projects.Sample("Item1"))
     End Sub
 
     <Fact>

@@ -65,8 +65,9 @@ Public Class NavigatorTests
                        Ui.ExpectCaption("Edit Item", caption)
                    Next
                    main.AddNodeRibbonButton.PerformClick()
-                   Pick(main.Navigator1.ContextMenu, "Add Item...").PerformClick()
-                   SectionMenu(main, 1, "i")
+                   Mouse(Row(main, 1, 99), "click 3 sleep 0.2 key i")
+                   ' The closed Section2's menu adds to Section2.
+                   Mouse(Row(main, 0, 4), "click 3 sleep 0.2 key i")
                    ItemMenu(main.Navigator1.SelectedNode, "Add Child...")
                    ItemMenu(main.Navigator1.Groups(1).Nodes(0), "Edit Item")
                    Mouse(Row(main, 1, 1), "click --repeat 2 --delay 80 1")
@@ -143,6 +144,18 @@ Public Class NavigatorTests
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
         Assert.Equal({"Text of", "3", "em", "It", "Text of Item1|Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub AnItemDroppedBelowTheItemsMovesToTheEndOfTheOpenSection()
+        Dim file As String = Projects.NewPath("saved.wxp")
+        Ui.Run(Sub(main)
+                   Drag(Row(main, 0, 0), Row(main, 0, 99))
+                   Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
+                   Save(main, file)
+               End Sub, Projects.Sample("Item1"))
+        Assert.Equal("Section1: Item2 (Item2a), Item1 | Section2: Item3", Projects.Outline(file))
+        Assert.Equal({"Text of Item1"}, PlainTexts(file, "Item1"))
     End Sub
 
     <Fact>

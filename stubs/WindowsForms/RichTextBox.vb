@@ -1,11 +1,23 @@
 ' Stand-in for Windows Forms' RichTextBox members that fail under Mono as WriterPad uses them,
-' compiled into WriterPad: the Rtf and SelectionFont setters, Redo, Find and the drag that
-' EnableAutoDragDrop starts. Everything else is Windows Forms' own.
+' compiled into WriterPad: the Text and Rtf setters, SelectionFont, LoadFile, Undo (with Ctrl+Z),
+' Redo, Find and the drag that EnableAutoDragDrop starts. Everything else is Windows Forms' own.
 Public Class RichTextBox
     Inherits Global.System.Windows.Forms.RichTextBox
 
     ' Where the mouse was pressed inside the selection, widened by the drag size; empty otherwise.
     Private _dragFrom As Rectangle
+
+    ' Windows empties the undo history when the whole text is replaced (Clear, Text, Rtf); Mono
+    ' keeps it, so Undo then cut characters out of the next item's text.
+    Public Overrides Property Text As String
+        Get
+            Return MyBase.Text
+        End Get
+        Set(ByVal value As String)
+            ClearUndo()
+            MyBase.Text = value
+        End Set
+    End Property
 
     ' Under Mono setting Rtf raises no TextChanged, where Windows raises it, and WriterPad marks the
     ' shown item changed from TextChanged.
@@ -15,14 +27,25 @@ Public Class RichTextBox
         End Get
         Set(ByVal value As String)
             MyBase.Rtf = value
+            ClearUndo()
             OnTextChanged(EventArgs.Empty)
         End Set
     End Property
 
+    ' Under Mono LoadFile of an RTF file raises no TextChanged (a plain-text file does), where
+    ' Windows raises it, so an imported file was not marked changed.
+    Public Overloads Sub LoadFile(ByVal path As String)
+        MyBase.LoadFile(path)
+        OnTextChanged(EventArgs.Empty)
+    End Sub
+
     ' Under Mono setting SelectionFont raises no TextChanged, where Windows raises it for a change
-    ' of character format, so the change was never marked or saved.
+    ' of character format, so the change was never marked or saved. The getter reads a selection
+    ' length that Mono keeps apart and that typing, SelectedText and clicks leave stale; past the
+    ' empty last line it then throws NullReferenceException. Setting SelectionLength renews it.
     Public Shadows Property SelectionFont As Font
         Get
+            If SelectionLength = 0 Then MyBase.SelectionLength = 0
             Return MyBase.SelectionFont
         End Get
         Set(ByVal value As Font)
@@ -31,11 +54,24 @@ Public Class RichTextBox
         End Set
     End Property
 
-    ' Under Mono Redo changes the text but does not repaint the box, which keeps showing the undone
-    ' text until something repaints all of it.
+    ' Under Mono Undo and Redo change the text but do not repaint the box, which keeps showing the
+    ' old text until something repaints all of it. Mono's own Ctrl+Z is sent to Undo here.
+    Public Shadows Sub Undo()
+        MyBase.Undo()
+        Refresh()
+    End Sub
+
     Public Shadows Sub Redo()
         MyBase.Redo()
         Refresh()
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+        MyBase.OnKeyDown(e)
+        If e.KeyData = (Keys.Control Or Keys.Z) AndAlso Not e.Handled Then
+            Undo()
+            e.Handled = True
+        End If
     End Sub
 
     ' Under Mono Find throws IndexOutOfRangeException from its own code for an empty string; this
