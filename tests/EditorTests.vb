@@ -148,9 +148,18 @@ Public Class EditorTests
                    Assert.Equal("Text of Item1 more", box.Text)
                    ' The screen shows the redone words at once.
                    Assert.Equal(typed, Shown(box, more))
-                   Press(box, "ctrl+z")
-                   Assert.Equal("Text of Item1", box.Text)
-                   Assert.NotEqual(typed, Shown(box, more))
+                   ' Cut text is shown again at once (selected), by Ctrl+Z and by the button.
+                   Dim t As Point = box.GetPositionFromCharIndex(1)
+                   Dim ext As Rectangle = Rectangle.FromLTRB(t.X, t.Y, box.GetPositionFromCharIndex(4).X, t.Y + box.Font.Height)
+                   box.Select(0, 5)
+                   Dim selected As Byte() = Shown(box, ext)
+                   For Each undo As Action In {Sub() Press(box, "ctrl+z"), Sub() main.UndoRibbonButton.PerformClick()}
+                       box.Select(0, 5)
+                       main.CutRibbonButtonGroupItem.PerformClick()
+                       undo()
+                       Assert.Equal("Text of Item1 more", box.Text)
+                       Assert.Equal(selected, Shown(box, ext))
+                   Next
                    ' Another item starts with nothing to undo.
                    Press(box, "space m o r e")
                    main.Navigator1.Groups(0).Nodes(1).Select()
