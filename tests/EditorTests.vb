@@ -216,9 +216,7 @@ Public Class EditorTests
                    main.Navigator1.Groups(0).Nodes(1).Select()
                    main.Navigator1.Groups(0).Nodes(0).Select()
                    main.ContentBox.Select(5, 2)
-                   Dim below As Point = main.ContentBox.PointToScreen(New Point(60, 60))
-                   Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} click 1", below.X, below.Y)) With {.UseShellExecute = False}).WaitForExit()
-                   System.Windows.Forms.Application.DoEvents()
+                   Ui.Mouse(main.ContentBox.PointToScreen(New Point(60, 60)), "click 1")
                    Press(main.ContentBox, "ctrl+f")
                    Dim dialog As FindReplaceDialog = Finder()
                    dialog.txtFind.Text = "Text"

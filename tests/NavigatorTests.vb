@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Drawing
 Imports PureComponents.Navigator
 
@@ -246,20 +245,6 @@ Public Class NavigatorTests
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Item1, Item2 (Item2a), Part, Whole | Section2: Item3", Projects.Outline(file))
         Assert.Equal({"Text of Item1 edited", "Item1", "Item1"}, PlainTexts(file, "Item1", "Part", "Whole"))
-    End Sub
-
-    ''' <summary>Moves the pointer to p and runs xdotool's actions there, while the window handles them.</summary>
-    Private Shared Sub Mouse(ByVal p As Point, ByVal actions As String)
-        Dim xdotool As Process = Process.Start(New ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} {2}", p.X, p.Y, actions)) With {.UseShellExecute = False})
-        ' The window handles the actions while they run, and what they sent last after.
-        Do
-            System.Windows.Forms.Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop Until xdotool.HasExited
-        For i As Integer = 1 To 20
-            System.Windows.Forms.Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>

@@ -127,6 +127,20 @@ Friend Module Ui
         RemoveHandler form.KeyDown, handler
     End Sub
 
+    ''' <summary>Moves the pointer to p and runs xdotool's actions there, while the window handles them.</summary>
+    Friend Sub Mouse(ByVal p As Point, ByVal actions As String)
+        Dim xdotool As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", String.Format("mousemove {0} {1} {2}", p.X, p.Y, actions)) With {.UseShellExecute = False})
+        ' The window handles the actions while they run, and what they sent last after.
+        Do
+            System.Windows.Forms.Application.DoEvents()
+            Thread.Sleep(10)
+        Loop Until xdotool.HasExited
+        For i As Integer = 1 To 20
+            System.Windows.Forms.Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+    End Sub
+
     Friend Sub Click(ByVal form As Control, ByVal text As String)
         Controls(form).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Sub
