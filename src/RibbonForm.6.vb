@@ -378,7 +378,7 @@ Public Class RichTextBoxAdvanced
 
     Public Sub ChangeStyle(ByVal style As FontStyle)
         Dim multiselect As Boolean = True
-        If SelectionLength > 1 Then
+        If SelectionLength > 1 AndAlso SelectionFont Is Nothing Then
             Dim oRTB As New RichTextBox
             Dim tempStart As Integer = Me.SelectionStart
             Dim tempLength As Integer = Me.SelectionLength
@@ -390,6 +390,7 @@ Public Class RichTextBoxAdvanced
             ' uses Xor, applying a style the character already has removes it.
             For i As Integer = 0 To tempEnd - 1
                 oRTB.Select(0 + i, 1)
+                Console.WriteLine("DBG " & i & " " & oRTB.SelectionStart & "," & oRTB.SelectionLength & " font " & (oRTB.SelectionFont Is Nothing) & " len " & oRTB.TextLength)
                 oRTB.SelectionFont = New Font(oRTB.SelectionFont, oRTB.SelectionFont.Style Xor style)
             Next
             oRTB.Select(0, oRTB.TextLength)
@@ -399,8 +400,8 @@ Public Class RichTextBoxAdvanced
             Me.Select(tempStart, tempLength)
             Exit Sub
         End If
-        ' For a caret or a single character, this toggles the selection font, so text typed next
-        ' takes the new style.
+        ' For a caret or a selection of one font, this toggles the selection font, so text typed
+        ' next takes the new style.
         Me.SelectionFont = New Font(Me.SelectionFont, Me.SelectionFont.Style Xor style)
     End Sub
 

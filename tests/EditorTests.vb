@@ -76,6 +76,31 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub StylesChangeExactlyTheSelectedCharactersAndAreKeptAndSaved()
+        Dim file As String = Projects.Sample("Item1")
+        Const styled As String = "bbbbbuuuiiiii"
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   ' Item1 shown again from its saved RTF.
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   box.Select(0, 8)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   ' "of " selected by the keys: Bold makes it plain, then it is underlined.
+                   box.Select(5, 0)
+                   Press(box, "shift+Right shift+Right shift+Right ctrl+b ctrl+u")
+                   box.Select(8, 5)
+                   Press(box, "ctrl+i")
+                   Assert.Equal(styled, Styles(box))
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Assert.Equal(styled, Styles(box))
+                   Press(box, "ctrl+s")
+               End Sub, file)
+        Ui.Run(Sub(main) Assert.Equal(styled, Styles(main.ContentBox)), file)
+    End Sub
+
+    <Fact>
     Public Sub AFontPickedInTheFontDialogIsMarkedKeptAcrossItemsAndSaved()
         Dim file As String = Projects.Sample("Item1")
         Ui.Run(Sub(main)
@@ -132,36 +157,48 @@ Public Class EditorTests
     Public Sub UndoAndRedoWorkAndTheirButtonsAreEnabledAsTheEditorAllows()
         Ui.Run(Sub(main)
                    Dim box As RichTextBoxAdvanced = main.ContentBox
+                   ' Item1 shown again from its saved RTF, which has a second, empty line.
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
                    Assert.False(main.UndoRibbonButton.Enabled OrElse main.RedoRibbonButton.Enabled)
-                   box.Select(box.TextLength, 0)
-                   Press(box, "space m o r e")
-                   ' "mor" on screen, clear of the caret.
-                   Dim m As Point = box.GetPositionFromCharIndex(14)
-                   Dim more As Rectangle = Rectangle.FromLTRB(m.X, m.Y, box.GetPositionFromCharIndex(17).X, m.Y + box.Font.Height)
-                   Dim typed As Byte() = Shown(box, more)
-                   Assert.True(main.UndoRibbonButton.Enabled AndAlso Not main.RedoRibbonButton.Enabled)
-                   main.UndoRibbonButton.PerformClick()
-                   Assert.Equal("Text of Item1", box.Text)
-                   Assert.NotEqual(typed, Shown(box, more))
-                   Assert.True(main.RedoRibbonButton.Enabled)
-                   main.RedoRibbonButton.PerformClick()
-                   Assert.Equal("Text of Item1 more", box.Text)
-                   ' The screen shows the redone words at once.
-                   Assert.Equal(typed, Shown(box, more))
-                   ' Cut text is shown again at once (selected), by Ctrl+Z and by the button.
-                   Dim t As Point = box.GetPositionFromCharIndex(1)
-                   Dim ext As Rectangle = Rectangle.FromLTRB(t.X, t.Y, box.GetPositionFromCharIndex(4).X, t.Y + box.Font.Height)
-                   box.Select(0, 5)
-                   Dim selected As Byte() = Shown(box, ext)
-                   For Each undo As Action In {Sub() Press(box, "ctrl+z"), Sub() main.UndoRibbonButton.PerformClick()}
-                       box.Select(0, 5)
-                       main.CutRibbonButtonGroupItem.PerformClick()
-                       undo()
-                       Assert.Equal("Text of Item1 more", box.Text)
-                       Assert.Equal(selected, Shown(box, ext))
+                   ' The text and the bold of its second character after each step.
+                   Dim state As Func(Of String) = Function()
+                                                      Dim start As Integer = box.SelectionStart, length As Integer = box.SelectionLength
+                                                      box.Select(1, 1)
+                                                      Dim bold As Boolean = box.SelectionFont.Bold
+                                                      box.Select(start, length)
+                                                      Return box.Text & bold
+                                                  End Function
+                   Dim states As New List(Of String) From {state()}
+                   For Each change As Action In {Sub() box.Select(5, 3), Sub() main.CutRibbonButtonGroupItem.PerformClick(),
+                                                 Sub() box.Select(0, 0), Sub() main.PasteRibbonButton.PerformClick(),
+                                                 Sub() box.Select(0, 2), Sub() main.BoldRibbonButtonGroupItem.PerformClick(),
+                                                 Sub() box.Select(2, 4), Sub() box.SelectedText = "T",
+                                                 Sub() box.Select(3, 0), Sub() Press(box, "x")}
+                       change()
+                       If main.UndoRibbonButton.Enabled AndAlso state() <> states.Last() Then states.Add(state())
                    Next
+                   Assert.Equal(6, states.Count)
+                   Assert.False(main.RedoRibbonButton.Enabled)
+                   ' Each Undo (Ctrl+Z and the button in turn) walks back one step, and Redo forward.
+                   For i As Integer = 4 To 0 Step -1
+                       If i Mod 2 = 0 Then Press(box, "ctrl+z") Else main.UndoRibbonButton.PerformClick()
+                       Assert.Equal(states(i), state())
+                   Next
+                   Assert.False(main.UndoRibbonButton.Enabled)
+                   For i As Integer = 1 To 5
+                       main.RedoRibbonButton.PerformClick()
+                       Assert.Equal(states(i), state())
+                   Next
+                   ' The screen shows the undone text at once, as a full repaint does.
+                   Dim line As New Rectangle(0, 0, box.ClientSize.Width, box.Font.Height)
+                   Dim typed As Byte() = Shown(box, line)
+                   main.UndoRibbonButton.PerformClick()
+                   Dim undone As Byte() = Shown(box, line)
+                   Assert.NotEqual(typed, undone)
+                   box.Refresh()
+                   Assert.Equal(Shown(box, line), undone)
                    ' Another item starts with nothing to undo.
-                   Press(box, "space m o r e")
                    main.Navigator1.Groups(0).Nodes(1).Select()
                    Assert.False(main.UndoRibbonButton.Enabled)
                    Press(box, "ctrl+z")
@@ -314,8 +351,16 @@ Public Class EditorTests
     <Fact>
     Public Sub SelectAllSelectsTheWholeText()
         Ui.Run(Sub(main)
-                   main.SelectAllRibbonButtonGroupItem.PerformClick()
-                   Assert.Equal("Text of Item1", main.ContentBox.SelectedText)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   ' Item1 shown again from its saved RTF, which ends in a line break, with the
+                   ' caret at its end.
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   For Each selectAll As Action In {Sub() main.SelectAllRibbonButtonGroupItem.PerformClick(), Sub() Press(box, "ctrl+a")}
+                       Press(box, "ctrl+End")
+                       selectAll()
+                       Assert.Equal(box.Text, box.SelectedText)
+                   Next
                End Sub, Projects.Sample("Item1"))
     End Sub
 
@@ -355,6 +400,20 @@ Public Class EditorTests
     ''' <summary>
     ''' The part of the box at area (in its client coordinates) as the screen shows it, as PNG.
     ''' </summary>
+    ''' <summary>
+    ''' The style of each character of the text up to its trailing line breaks: b(old), i(talic),
+    ''' u(nderline), or - for none.
+    ''' </summary>
+    Private Shared Function Styles(ByVal box As RichTextBoxAdvanced) As String
+        Dim result As String = ""
+        For i As Integer = 0 To box.Text.TrimEnd().Length - 1
+            box.Select(i, 1)
+            Dim f As Font = box.SelectionFont
+            result &= If(f.Bold, "b", If(f.Italic, "i", If(f.Underline, "u", "-")))
+        Next
+        Return result
+    End Function
+
     Private Shared Function Shown(ByVal box As Control, ByVal area As Rectangle) As Byte()
         System.Windows.Forms.Application.DoEvents()
         Using shot As New Bitmap(area.Width, area.Height), g As Graphics = Graphics.FromImage(shot), png As New MemoryStream()

@@ -1,11 +1,25 @@
 ' Stand-in for Windows Forms' RichTextBox members that fail under Mono as WriterPad uses them,
-' compiled into WriterPad: the Text and Rtf setters, SelectionFont, LoadFile, Undo (with Ctrl+Z),
-' Redo, Find and the drag that EnableAutoDragDrop starts. Everything else is Windows Forms' own.
+' compiled into WriterPad: the Text and Rtf setters, SelectionFont, LoadFile, the undo history
+' (Undo with Ctrl+Z, Redo, CanUndo, CanRedo, ClearUndo), SelectAll with Ctrl+A, Find and the drag
+' that EnableAutoDragDrop starts. Everything else is Windows Forms' own.
 Public Class RichTextBox
     Inherits Global.System.Windows.Forms.RichTextBox
 
     ' Where the mouse was pressed inside the selection, widened by the drag size; empty otherwise.
     Private _dragFrom As Rectangle
+
+    ' Mono's own undo gives back the wrong text once the text has more than one line, as each shown
+    ' item has: a range that Cut, Paste or SelectedText removed or inserted comes back one character
+    ' off. The box keeps its own history instead, of the content ({Rtf, Text}) before each change
+    ' of the text or its format, so each change, a typed character too, is one step.
+    Private ReadOnly _undo As New Stack(Of String())
+    Private ReadOnly _redo As New Stack(Of String())
+    Private _current As String()
+    Private _restoring As Boolean
+
+    Public Sub New()
+        ClearUndo()
+    End Sub
 
     ' Windows empties the undo history when the whole text is replaced (Clear, Text, Rtf); Mono
     ' keeps it, so Undo then cut characters out of the next item's text.
@@ -14,8 +28,10 @@ Public Class RichTextBox
             Return MyBase.Text
         End Get
         Set(ByVal value As String)
-            ClearUndo()
+            _restoring = True
             MyBase.Text = value
+            _restoring = False
+            ClearUndo()
         End Set
     End Property
 
@@ -41,11 +57,13 @@ Public Class RichTextBox
 
     ' Under Mono setting SelectionFont raises no TextChanged, where Windows raises it for a change
     ' of character format, so the change was never marked or saved. The getter reads a selection
-    ' length that Mono keeps apart and that typing, SelectedText and clicks leave stale; past the
-    ' empty last line it then throws NullReferenceException. Setting SelectionLength renews it.
+    ' length that Mono keeps apart and that typing, SelectedText, clicks and keys leave stale; it
+    ' then gives the font before a selection, or past the empty last line throws
+    ' NullReferenceException. Setting SelectionLength renews it, in a shown box only: in one never
+    ' shown, Mono counts the end of a line into a selection that reaches it.
     Public Shadows Property SelectionFont As Font
         Get
-            If SelectionLength = 0 Then MyBase.SelectionLength = 0
+            If IsHandleCreated Then MyBase.SelectionLength = SelectionLength
             Return MyBase.SelectionFont
         End Get
         Set(ByVal value As Font)
@@ -54,22 +72,82 @@ Public Class RichTextBox
         End Set
     End Property
 
-    ' Under Mono Undo and Redo change the text but do not repaint the box, which keeps showing the
-    ' old text until something repaints all of it. Mono's own Ctrl+Z is sent to Undo here.
+    Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+        If Not _restoring AndAlso MyBase.Rtf <> _current(0) Then
+            _undo.Push(_current)
+            _redo.Clear()
+            _current = New String() {MyBase.Rtf, MyBase.Text}
+        End If
+        MyBase.OnTextChanged(e)
+    End Sub
+
+    Public Shadows ReadOnly Property CanUndo As Boolean
+        Get
+            Return _undo.Count > 0
+        End Get
+    End Property
+
+    Public Shadows ReadOnly Property CanRedo As Boolean
+        Get
+            Return _redo.Count > 0
+        End Get
+    End Property
+
+    Public Shadows Sub ClearUndo()
+        _undo.Clear()
+        _redo.Clear()
+        _current = New String() {MyBase.Rtf, MyBase.Text}
+    End Sub
+
     Public Shadows Sub Undo()
-        MyBase.Undo()
-        Refresh()
+        If CanUndo Then Restore(_undo.Pop(), _redo)
     End Sub
 
     Public Shadows Sub Redo()
-        MyBase.Redo()
-        Refresh()
+        If CanRedo Then Restore(_redo.Pop(), _undo)
     End Sub
 
+    ' Puts back a content of the history, keeping the one it replaces on the other stack. As on
+    ' Windows, the text that differs from it is selected, and the box is repainted (Mono repaints
+    ' only part of it).
+    Private Sub Restore(ByVal content() As String, ByVal other As Stack(Of String()))
+        other.Push(_current)
+        Dim before As String = MyBase.Text
+        _restoring = True
+        MyBase.Rtf = content(0)
+        ' Mono's RTF reader adds an empty line for the closing \par.
+        MyBase.Select(content(1).Length, TextLength - content(1).Length)
+        MyBase.SelectedText = ""
+        _restoring = False
+        _current = New String() {MyBase.Rtf, MyBase.Text}
+        Dim after As String = _current(1)
+        Dim first As Integer = 0
+        Do While first < Math.Min(before.Length, after.Length) AndAlso before(first) = after(first)
+            first += 1
+        Loop
+        Dim last As Integer = 0
+        Do While last < Math.Min(before.Length, after.Length) - first AndAlso before(before.Length - 1 - last) = after(after.Length - 1 - last)
+            last += 1
+        Loop
+        [Select](first, after.Length - first - last)
+        Refresh()
+        OnTextChanged(EventArgs.Empty)
+    End Sub
+
+    ' Under Mono SelectAll selects nothing when the caret is at the end of a text that ends in a
+    ' line break.
+    Public Shadows Sub SelectAll()
+        [Select](0, TextLength)
+    End Sub
+
+    ' Mono's own Ctrl+Z and Ctrl+A go to its own Undo and SelectAll; they are sent to these here.
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
         MyBase.OnKeyDown(e)
         If e.KeyData = (Keys.Control Or Keys.Z) AndAlso Not e.Handled Then
             Undo()
+            e.Handled = True
+        ElseIf e.KeyData = (Keys.Control Or Keys.A) AndAlso Not e.Handled Then
+            SelectAll()
             e.Handled = True
         End If
     End Sub
