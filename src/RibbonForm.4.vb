@@ -535,6 +535,7 @@ Partial Public Class RibbonForm
                 ' The editing area is enabled only after a project has been loaded into the
                 ' navigator.
                 Me.SplitContainer1.Enabled = True
+                Me.ContentBox.Focus()
             End If
         Catch ex As Exception
             Throw

@@ -273,10 +273,11 @@ Partial Public Class RibbonForm
             _nodeChanged = False
             SetChanged(False)
 
-            ' Under Mono the form hands the focus back after the save question to the editor, which
-            ' is disabled by then and takes none, and no key reaches the form; focused before it
-            ' is disabled, the editor keeps the focus and its keys reach the form's KeyPreview.
+            ' Under Mono a closing dialog hands the focus back to the form's active control even
+            ' when it is disabled, and then no key reaches the form: the form takes the focus, and
+            ' the ribbon becomes the active control.
             Focus()
+            ActiveControl = Ribbon1
             SplitContainer1.Enabled = False
         End If
 

@@ -243,6 +243,17 @@ Public Class ProjectFileTests
                    End Sub, project)
         Next
         Assert.Equal("Text of Item1 Yes", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
+        ' After Close the keys reach the window after a dialog too, and a project opened then takes
+        ' typing in its editor.
+        Ui.Run(Sub(main)
+                   Ui.Press(main, "ctrl+w")
+                   Ui.Expect("Open", "Cancel")
+                   Ui.Press(main, "ctrl+o")
+                   Ui.ExpectFile("Open", project)
+                   Ui.Press(main, "ctrl+o")
+                   Ui.Press(main, "z")
+                   Assert.Contains("z", main.ContentBox.Text)
+               End Sub, project)
     End Sub
 
     <Fact>
