@@ -29,10 +29,13 @@ Public Class NavigatorTests
                    Ui.Expect("Remove Section", "Yes")
                    SectionMenu(main, 2, "e")
                    Ui.Expect("Remove Section", "Yes")
+                   main.Navigator1.Groups(1).Select()
                    main.RemoveGroupRibbonButton.PerformClick()
+                   Ui.ExpectCaption("Edit Section", "Fresh")
+                   main.AddGroupRibbonButton.PerformClick()
                    Save(main, file)
                End Sub, Projects.Sample())
-        Assert.Equal("Notes:  | Section3: ", Projects.Outline(file))
+        Assert.Equal("Notes:  | Section1: Item1, Item2 (Item2a) | Fresh: ", Projects.Outline(file))
         Assert.Equal("Loose ends", New ProjectData(file).Groups(0).Description)
     End Sub
 
@@ -146,14 +149,17 @@ Public Class NavigatorTests
     End Sub
 
     <Fact>
-    Public Sub AnItemDroppedBelowTheItemsMovesToTheEndOfTheOpenSection()
+    Public Sub AnItemDroppedBelowTheItemsOrOnItsSectionMovesToTheEndOfTheSectionAndIsSavedThere()
         Dim file As String = Projects.NewPath("saved.wxp")
         Ui.Run(Sub(main)
+                   Ui.ExpectCaption("Edit Item", "Third")
+                   main.AddNodeRibbonButton.PerformClick()
                    Drag(Row(main, 0, 0), Row(main, 0, 99))
                    Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
+                   Drag(Row(main, 0, 0), Row(main, 0, -1))
                    Save(main, file)
                End Sub, Projects.Sample("Item1"))
-        Assert.Equal("Section1: Item2 (Item2a), Item1 | Section2: Item3", Projects.Outline(file))
+        Assert.Equal("Section1: Third, Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(file))
         Assert.Equal({"Text of Item1"}, PlainTexts(file, "Item1"))
     End Sub
 

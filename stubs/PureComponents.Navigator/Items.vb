@@ -226,9 +226,11 @@ Namespace PureComponents.Navigator
 
         Protected Overrides Sub RemoveItem(ByVal index As Integer)
             Dim item As Group = Items(index)
+            Dim before As New List(Of Group)(Items)
             MyBase.RemoveItem(index)
             item._navigator = Nothing
             _navigator.OnGroupRemoved(item, index)
+            _navigator.ReportShifts(Me, before, item)
         End Sub
 
         Protected Overrides Sub ClearItems()
@@ -311,8 +313,10 @@ Namespace PureComponents.Navigator
         Protected Overrides Sub RemoveItem(ByVal index As Integer)
             Dim item As Node = Items(index)
             Dim nav As Navigator = Navigator
+            Dim before As New List(Of Node)(Items)
             Detach(item)
             If nav IsNot Nothing Then nav.OnNodeRemoved(item)
+            If nav IsNot Nothing Then nav.ReportShifts(Me, before, item)
         End Sub
 
         Protected Overrides Sub ClearItems()
