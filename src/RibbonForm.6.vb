@@ -390,7 +390,6 @@ Public Class RichTextBoxAdvanced
             ' uses Xor, applying a style the character already has removes it.
             For i As Integer = 0 To tempEnd - 1
                 oRTB.Select(0 + i, 1)
-                Console.WriteLine("DBG " & i & " " & oRTB.SelectionStart & "," & oRTB.SelectionLength & " font " & (oRTB.SelectionFont Is Nothing) & " len " & oRTB.TextLength)
                 oRTB.SelectionFont = New Font(oRTB.SelectionFont, oRTB.SelectionFont.Style Xor style)
             Next
             oRTB.Select(0, oRTB.TextLength)

@@ -89,7 +89,9 @@ Public Class EditorTests
                    ' "of " selected by the keys: Bold makes it plain, then it is underlined.
                    box.Select(5, 0)
                    Press(box, "shift+Right shift+Right shift+Right ctrl+b ctrl+u")
-                   box.Select(8, 5)
+                   ' "Item1" selected by a double click.
+                   Dim word As Point = box.PointToScreen(box.GetPositionFromCharIndex(10))
+                   Ui.Mouse(New Point(word.X, word.Y + 5), "click --repeat 2 1")
                    Press(box, "ctrl+i")
                    Assert.Equal(styled, Styles(box))
                    main.Navigator1.Groups(0).Nodes(1).Select()

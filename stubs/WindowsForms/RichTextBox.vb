@@ -59,11 +59,14 @@ Public Class RichTextBox
     ' of character format, so the change was never marked or saved. The getter reads a selection
     ' length that Mono keeps apart and that typing, SelectedText, clicks and keys leave stale; it
     ' then gives the font before a selection, or past the empty last line throws
-    ' NullReferenceException. Setting SelectionLength renews it, in a shown box only: in one never
-    ' shown, Mono counts the end of a line into a selection that reaches it.
+    ' NullReferenceException. The copy is renewed here (setting SelectionLength would move a
+    ' selection made with the mouse), in a shown box only: in one never shown, Mono counts the end
+    ' of a line into a selection that reaches it.
+    Private Shared ReadOnly _selectionLength As Reflection.FieldInfo = GetType(TextBoxBase).GetField("selection_length", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+
     Public Shadows Property SelectionFont As Font
         Get
-            If IsHandleCreated Then MyBase.SelectionLength = SelectionLength
+            If IsHandleCreated Then _selectionLength?.SetValue(Me, SelectionLength)
             Return MyBase.SelectionFont
         End Get
         Set(ByVal value As Font)
