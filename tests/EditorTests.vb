@@ -81,9 +81,7 @@ Public Class EditorTests
         Const styled As String = "bbbbbuuuiiiii"
         Ui.Run(Sub(main)
                    Dim box As RichTextBoxAdvanced = main.ContentBox
-                   ' Item1 shown again from its saved RTF.
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    box.Select(0, 8)
                    main.BoldRibbonButtonGroupItem.PerformClick()
                    ' "of " selected by the keys: Bold makes it plain, then it is underlined.
@@ -94,8 +92,7 @@ Public Class EditorTests
                    Ui.Mouse(New Point(word.X, word.Y + 5), "click --repeat 2 1")
                    Press(box, "ctrl+i")
                    Assert.Equal(styled, Styles(box))
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    Assert.Equal(styled, Styles(box))
                    Press(box, "ctrl+s")
                End Sub, file)
@@ -110,8 +107,7 @@ Public Class EditorTests
                    ExpectFontSize("20")
                    main.FontRibbonButton.PerformClick()
                    Assert.EndsWith("*", main.Ribbon1.Text)
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    Press(main.ContentBox, "ctrl+s")
                End Sub, file)
         Assert.Contains("\fs40 Text", CStr(New ProjectData(file).NodeDataTable.Select("Caption = 'Item1'")(0)("Content")))
@@ -159,9 +155,7 @@ Public Class EditorTests
     Public Sub UndoAndRedoWorkAndTheirButtonsAreEnabledAsTheEditorAllows()
         Ui.Run(Sub(main)
                    Dim box As RichTextBoxAdvanced = main.ContentBox
-                   ' Item1 shown again from its saved RTF, which has a second, empty line.
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    Assert.False(main.UndoRibbonButton.Enabled OrElse main.RedoRibbonButton.Enabled)
                    ' The text and the bold of its second character after each step.
                    Dim state As Func(Of String) = Function()
@@ -237,9 +231,7 @@ Public Class EditorTests
     Public Sub SpellCheckGoesOnWithTheCaretAtTheEnd()
         Ui.Run(Sub(main)
                    main.ContentBox.Text = "We writte teh wrold"
-                   ' Shown again from its saved RTF, which ends in an empty line.
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    Press(main.ContentBox, "ctrl+End")
                    For i As Integer = 1 To 3
                        Ui.Expect("Spell Check", "Replace")
@@ -252,8 +244,7 @@ Public Class EditorTests
     <Fact>
     Public Sub FindFromTheBeginningFindsTheShownItemAfterAClickBelowItsText()
         Ui.Run(Sub(main)
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    main.ContentBox.Select(5, 2)
                    Ui.Mouse(main.ContentBox.PointToScreen(New Point(60, 60)), "click 1")
                    Press(main.ContentBox, "ctrl+f")
@@ -354,10 +345,7 @@ Public Class EditorTests
     Public Sub SelectAllSelectsTheWholeText()
         Ui.Run(Sub(main)
                    Dim box As RichTextBoxAdvanced = main.ContentBox
-                   ' Item1 shown again from its saved RTF, which ends in a line break, with the
-                   ' caret at its end.
-                   main.Navigator1.Groups(0).Nodes(1).Select()
-                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   ShowItem1Again(main)
                    For Each selectAll As Action In {Sub() main.SelectAllRibbonButtonGroupItem.PerformClick(), Sub() Press(box, "ctrl+a")}
                        Press(box, "ctrl+End")
                        selectAll()
@@ -402,6 +390,15 @@ Public Class EditorTests
     ''' <summary>
     ''' The part of the box at area (in its client coordinates) as the screen shows it, as PNG.
     ''' </summary>
+    ''' <summary>
+    ''' Selects Item2 and then Item1 again, so Item1 is saved and shown from its saved RTF, which
+    ''' has a second, empty line.
+    ''' </summary>
+    Private Shared Sub ShowItem1Again(ByVal main As RibbonForm)
+        main.Navigator1.Groups(0).Nodes(1).Select()
+        main.Navigator1.Groups(0).Nodes(0).Select()
+    End Sub
+
     ''' <summary>
     ''' The style of each character of the text up to its trailing line breaks: b(old), i(talic),
     ''' u(nderline), or - for none.

@@ -76,10 +76,13 @@ Public Class RichTextBox
     End Property
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-        If Not _restoring AndAlso MyBase.Rtf <> _current(0) Then
-            _undo.Push(_current)
-            _redo.Clear()
-            _current = New String() {MyBase.Rtf, MyBase.Text}
+        If Not _restoring Then
+            Dim rtf As String = MyBase.Rtf
+            If rtf <> _current(0) Then
+                _undo.Push(_current)
+                _redo.Clear()
+                _current = New String() {rtf, MyBase.Text}
+            End If
         End If
         MyBase.OnTextChanged(e)
     End Sub
