@@ -36,14 +36,51 @@ Public Class RichTextBox
     End Property
 
     ' Under Mono setting Rtf raises no TextChanged, where Windows raises it, and WriterPad marks the
-    ' shown item changed from TextChanged.
+    ' shown item changed from TextChanged. Mono's reader also takes the closing \par, which ends each
+    ' RTF that Mono or Windows writes, as one more line, so an item gained an empty line each time
+    ' it was shown; that \par is left out.
     Public Shadows Property Rtf As String
         Get
             Return MyBase.Rtf
         End Get
         Set(ByVal value As String)
+            Dim body As String = value.TrimEnd().TrimEnd("}"c).TrimEnd()
+            If body.EndsWith("\par") Then value = value.Remove(body.Length - 4, 4)
             MyBase.Rtf = value
+            MendRuns(value)
             ClearUndo()
+            OnTextChanged(EventArgs.Empty)
+        End Set
+    End Property
+
+    ' Mono writes no closing \par for a selection that ends in a line break before the end of the
+    ' text, so that line break was read back as the closing \par; it is written here. Setting SelectedRtf, Mono puts
+    ' the lines after the first on new lines below the selection's line, and keeps the closing
+    ' \par's line; here the RTF's text takes the selection's place, and each run its font.
+    Public Shadows Property SelectedRtf As String
+        Get
+            Dim value As String = MyBase.SelectedRtf
+            If SelectedText.EndsWith(vbLf) AndAlso SelectionStart + SelectionLength < TextLength Then value = value.Insert(value.LastIndexOf("}"), "\par" & vbCrLf)
+            Return value
+        End Get
+        Set(ByVal value As String)
+            Dim source As New RichTextBox With {.Rtf = value}
+            Dim text As String = source.Text
+            Dim start As Integer = SelectionStart
+            _restoring = True
+            MyBase.SelectedText = text
+            Dim from As Integer = 0
+            For i As Integer = 1 To text.Length
+                If i = text.Length OrElse text(i) = vbLf OrElse text(i - 1) = vbLf OrElse Not source.FontAt(i).Equals(source.FontAt(from)) Then
+                    If text(from) <> vbLf Then
+                        MyBase.Select(start + from, i - from)
+                        MyBase.SelectionFont = source.FontAt(from)
+                    End If
+                    from = i
+                End If
+            Next
+            _restoring = False
+            MyBase.Select(start + text.Length, 0)
             OnTextChanged(EventArgs.Empty)
         End Set
     End Property
@@ -56,22 +93,133 @@ Public Class RichTextBox
     End Sub
 
     ' Under Mono setting SelectionFont raises no TextChanged, where Windows raises it for a change
-    ' of character format, so the change was never marked or saved. The getter reads a selection
-    ' length that Mono keeps apart and that typing, SelectedText, clicks and keys leave stale; it
-    ' then gives the font before a selection, or past the empty last line throws
-    ' NullReferenceException. The copy is renewed here (setting SelectionLength would move a
-    ' selection made with the mouse), in a shown box only: in one never shown, Mono counts the end
-    ' of a line into a selection that reaches it.
+    ' of character format, so the change was never marked or saved. For a selection that reaches
+    ' over a line end it also changes the character after the selection, whose font is put back, and
+    ' on a selection's last line end it leaves an extra \par; the line ends at its end are left out.
+    ' Mono's getter reads a selection length that it keeps apart and that typing, clicks and keys
+    ' leave stale, and finds the selection's end on its first line: it gave the font before a
+    ' selection, or of the character before the last of a line, or threw NullReferenceException
+    ' over a line end. For a selection the font is read here from Mono's own line tags; for a caret
+    ' Mono's getter serves once its copy of the length is 0.
     Private Shared ReadOnly _selectionLength As Reflection.FieldInfo = GetType(TextBoxBase).GetField("selection_length", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private Shared ReadOnly _document As Reflection.FieldInfo = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private Shared ReadOnly _charIndexToLineTag As Reflection.MethodInfo = _document.FieldType.GetMethod("CharIndexToLineTag", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private Shared ReadOnly _tags As Reflection.FieldInfo = _document.FieldType.Assembly.GetType("System.Windows.Forms.Line").GetField("tags", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
 
     Public Shadows Property SelectionFont As Font
         Get
-            If IsHandleCreated Then _selectionLength?.SetValue(Me, SelectionLength)
+            Dim font As Font = Nothing
+            For i As Integer = SelectionStart To SelectionStart + SelectionLength - 1
+                If font Is Nothing Then
+                    font = FontAt(i)
+                ElseIf Not font.Equals(FontAt(i)) Then
+                    Return Nothing
+                End If
+            Next
+            If font IsNot Nothing Then Return font
+            _selectionLength.SetValue(Me, 0)
             Return MyBase.SelectionFont
         End Get
         Set(ByVal value As Font)
-            MyBase.SelectionFont = value
+            Dim start As Integer = SelectionStart
+            Dim text As String = SelectedText
+            Dim length As Integer = text.TrimEnd(vbLf(0)).Length
+            Dim kept As Font = If(text.Substring(0, length).Contains(vbLf) AndAlso start + length < TextLength AndAlso MyBase.Text(start + length) <> vbLf, FontAt(start + length), Nothing)
+            If text.Length > length Then MyBase.Select(start, length)
+            If length > 0 OrElse text = "" Then MyBase.SelectionFont = value
+            If kept IsNot Nothing Then
+                MyBase.Select(start + length, 1)
+                MyBase.SelectionFont = kept
+            End If
+            If text.Length > length OrElse kept IsNot Nothing Then MyBase.Select(start, text.Length)
             OnTextChanged(EventArgs.Empty)
+        End Set
+    End Property
+
+    ' The font of the character at index: the first of its line's tags that reaches past it (a tag
+    ' may be empty; a line's last tag holds its line end too).
+    Private Function FontAt(ByVal index As Integer) As Font
+        Dim found() As Object = {index, Nothing, Nothing, 0}
+        _charIndexToLineTag.Invoke(_document.GetValue(Me), found)
+        Dim tag As Object = _tags.GetValue(found(1))
+        Do While tag.Start - 1 + tag.Length <= found(3) AndAlso tag.Next IsNot Nothing
+            tag = tag.Next
+        Loop
+        Return tag.Font
+    End Function
+
+    ' Mono's RTF reader adds the text of a run at a line's end to the tag of the character before
+    ' the last, so a run of one character took the font of the run before it whenever another run
+    ' followed on its line. The fonts are read here from the RTF itself (font table, \f, \fs, \b,
+    ' \i, \ul, \strike, \plain, groups) and given to the runs of each line whose length they match.
+    Private Sub MendRuns(ByVal rtf As String)
+        Dim names As New Dictionary(Of Integer, String)
+        Dim lines As New List(Of List(Of Object())) From {New List(Of Object())}
+        Dim format() As Object = {0, 24, FontStyle.Regular, ""}
+        Dim saved As New Stack(Of Object())
+        Dim starts As Boolean = False
+        Dim fallback As Integer = 0
+        For Each token As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(rtf, "\\([a-z]+)(-?\d+)? ?|\\'[0-9a-f]{2}|\\[^a-z]|[{}]|[^\\{}\r\n]")
+            Dim word As String = token.Groups(1).Value
+            Dim number As Integer = If(token.Groups(2).Success, CInt(token.Groups(2).Value), 1)
+            If token.Value = "{" Then
+                saved.Push(CType(format.Clone(), Object()))
+                starts = True
+                Continue For
+            ElseIf token.Value = "}" Then
+                If saved.Count > 0 Then format = saved.Pop()
+            ElseIf starts AndAlso (word = "fonttbl" OrElse word = "colortbl" OrElse word = "stylesheet" OrElse word = "info" OrElse word = "pict" OrElse token.Value = "\*") Then
+                format(3) = If(word = "", "*", word)
+            ElseIf format(3) = "fonttbl" Then
+                If word = "f" Then
+                    names(number) = ""
+                ElseIf word = "" AndAlso names.Count > 0 AndAlso token.Value <> ";" Then
+                    names(names.Keys.Last()) &= token.Value
+                End If
+            ElseIf format(3) <> "" Then
+            ElseIf word = "par" OrElse word = "line" Then
+                lines.Add(New List(Of Object()))
+            ElseIf word = "plain" Then
+                format = {format(0), 24, FontStyle.Regular, ""}
+            ElseIf word = "f" OrElse word = "fs" Then
+                format(If(word = "f", 0, 1)) = number
+            ElseIf word = "b" OrElse word = "i" OrElse word = "ul" OrElse word = "ulnone" OrElse word = "strike" Then
+                Dim style As FontStyle = If(word = "b", FontStyle.Bold, If(word = "i", FontStyle.Italic, If(word = "strike", FontStyle.Strikeout, FontStyle.Underline)))
+                format(2) = If(number <> 0 AndAlso word <> "ulnone", format(2) Or style, format(2) And Not style)
+            ElseIf fallback > 0 AndAlso word = "" Then
+                fallback -= 1
+            ElseIf word = "" OrElse word = "tab" OrElse word = "u" Then
+                lines(lines.Count - 1).Add(CType(format.Clone(), Object()))
+                If word = "u" Then fallback = 1
+            End If
+            starts = False
+        Next
+        Dim texts() As String = MyBase.Text.Split(vbLf)
+        Dim start As Integer = 0
+        For line As Integer = 0 To Math.Min(texts.Length, lines.Count) - 1
+            Dim chars As List(Of Object()) = lines(line)
+            If chars.Count = texts(line).Length Then
+                Dim from As Integer = 0
+                For i As Integer = 1 To chars.Count
+                    If i = chars.Count OrElse Not chars(i).Take(3).SequenceEqual(chars(from).Take(3)) Then
+                        MyBase.Select(start + from, i - from)
+                        MyBase.SelectionFont = New Font(If(names.ContainsKey(chars(from)(0)), names(chars(from)(0)), Font.Name), CSng(chars(from)(1) / 2), CType(chars(from)(2), FontStyle))
+                        from = i
+                    End If
+                Next
+            End If
+            start += texts(line).Length + 1
+        Next
+    End Sub
+
+    ' Mono counts each line end in a selection as two characters, where Text, Select and
+    ' SelectedText count one, as Windows does.
+    Public Shadows Property SelectionLength As Integer
+        Get
+            Return SelectedText.Length
+        End Get
+        Set(ByVal value As Integer)
+            MyBase.SelectionLength = value
         End Set
     End Property
 
