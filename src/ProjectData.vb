@@ -471,6 +471,8 @@ Public Class ProjectData ' compileable
 
                 ' This reads the inline schema and data that SaveFile writes with WriteSchema.
                 _DocumentDataSet.ReadXml(filePath, XmlReadMode.ReadSchema)
+                ' XML of another kind reads no document row, which every property needs.
+                If _DocumentDataTable.Rows.Count = 0 Then Throw New DataException(filePath & " holds no WriterPad project.")
 
 #End Region
 

@@ -203,6 +203,18 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub AddingASectionLeavesNothingToUndoOrRedo()
+        Ui.Run(Sub(main)
+                   Press(main.ContentBox, "x y")
+                   main.UndoRibbonButton.PerformClick()
+                   Assert.True(main.UndoRibbonButton.Enabled AndAlso main.RedoRibbonButton.Enabled)
+                   Ui.ExpectCaption("Edit Section", "Section3")
+                   main.AddGroupRibbonButton.PerformClick()
+                   Assert.False(main.UndoRibbonButton.Enabled OrElse main.RedoRibbonButton.Enabled)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
     Public Sub SpellCheckReplacesDeletesAndAddsTheWordsTheUserChooses()
         Dim userFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dictionaries", "user.dic")
         Dim suggestions As String = ""
@@ -288,6 +300,28 @@ Public Class EditorTests
                    dialog.chkMatchWord.Checked = True
                    Ui.Expect("End of Document", "OK")
                    dialog.btnFind.PerformClick()
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
+    Public Sub WholeWordFindsAWordBeforePunctuationButNotInsideAnother()
+        Ui.Run(Sub(main)
+                   main.ContentBox.Text = "the cat sat, the Cat, category"
+                   For Each matchCase As Boolean In {False, True}
+                       main.FindRibbonButtonGroupItem.PerformClick()
+                       Dim dialog As FindReplaceDialog = Finder()
+                       dialog.txtFind.Text = "Cat"
+                       dialog.chkBeginning.Checked = True
+                       dialog.chkMatchCase.Checked = matchCase
+                       dialog.chkMatchWord.Checked = True
+                       Dim found As String = ""
+                       Ui.Expect("End of Document", "OK")
+                       Do
+                           dialog.btnFind.PerformClick()
+                           If Not dialog.IsDisposed Then found &= main.ContentBox.SelectedText & main.ContentBox.SelectionStart & " "
+                       Loop Until dialog.IsDisposed
+                       Assert.Equal(If(matchCase, "Cat17 ", "cat4 Cat17 "), found)
+                   Next
                End Sub, Projects.Sample("Item1"))
     End Sub
 
@@ -388,9 +422,6 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' The part of the box at area (in its client coordinates) as the screen shows it, as PNG.
-    ''' </summary>
-    ''' <summary>
     ''' Selects Item2 and then Item1 again, so Item1 is saved and shown from its saved RTF, which
     ''' has a second, empty line.
     ''' </summary>
@@ -413,6 +444,9 @@ Public Class EditorTests
         Return result
     End Function
 
+    ''' <summary>
+    ''' The part of the box at area (in its client coordinates) as the screen shows it, as PNG.
+    ''' </summary>
     Private Shared Function Shown(ByVal box As Control, ByVal area As Rectangle) As Byte()
         System.Windows.Forms.Application.DoEvents()
         Using shot As New Bitmap(area.Width, area.Height), g As Graphics = Graphics.FromImage(shot), png As New MemoryStream()

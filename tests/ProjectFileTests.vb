@@ -35,14 +35,27 @@ Public Class ProjectFileTests
 
     <Fact>
     Public Sub OpeningABadFileSaysSoAndKeepsTheProject()
+        Dim project As String = Projects.Sample()
         Dim bad As String = Projects.NewPath("bad.wxp")
         File.WriteAllText(bad, "not a project")
+        ' XML of another kind.
+        Dim other As String = Projects.NewPath("other.wxp")
+        File.WriteAllText(other, "<foo><bar>1</bar></foo>")
         Ui.Run(Sub(main)
-                   Ui.ExpectFile("Open", bad)
-                   Ui.Expect("Could Not Open File", "OK")
-                   Ui.MenuClick(main, "Open", "Open WriterPad Project")
-                   Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
-               End Sub, Projects.Sample())
+                   For Each opened As String In {bad, other}
+                       Ui.ExpectFile("Open", opened)
+                       Ui.Expect("Could Not Open File", "OK")
+                       Ui.MenuClick(main, "Open", "Open WriterPad Project")
+                       Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
+                       Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
+                   Next
+                   ' The program works on: a key types into the shown item, Ctrl+S saves it, and
+                   ' the navigator shows another item.
+                   Ui.Press(main, "q ctrl+s")
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   Assert.Equal("Text of Item2", main.ContentBox.Text.TrimEnd())
+               End Sub, project)
+        Assert.Contains("q", TextOf(New ProjectData(project).Groups(0).Nodes(0)))
     End Sub
 
     <Fact>

@@ -22,12 +22,15 @@ Public Class RichTextBox
     End Sub
 
     ' Windows empties the undo history when the whole text is replaced (Clear, Text, Rtf); Mono
-    ' keeps it, so Undo then cut characters out of the next item's text.
+    ' keeps it, so Undo then cut characters out of the next item's text. It is emptied before the
+    ' TextChanged that the set raises, which the Undo and Redo buttons follow, and again after, to
+    ' take the new content.
     Public Overrides Property Text As String
         Get
             Return MyBase.Text
         End Get
         Set(ByVal value As String)
+            ClearUndo()
             _restoring = True
             MyBase.Text = value
             _restoring = False
@@ -159,10 +162,18 @@ Public Class RichTextBox
     End Sub
 
     ' Under Mono Find throws IndexOutOfRangeException from its own code for an empty string; this
-    ' answers "not found".
+    ' answers "not found". With WholeWord Mono takes a punctuation mark after a word as part of
+    ' it, so "cat," is never found; here, as on Windows, a word is bounded by anything that is not
+    ' a letter or digit.
     Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal [end] As Integer, ByVal options As RichTextBoxFinds) As Integer
         If str = "" Then Return -1
-        Return MyBase.Find(str, start, [end], options)
+        If (options And RichTextBoxFinds.WholeWord) = 0 Then Return MyBase.Find(str, start, [end], options)
+        Dim all As String = MyBase.Text
+        Dim found As Integer = start - 1
+        Do
+            found = MyBase.Find(str, found + 1, [end], options And Not RichTextBoxFinds.WholeWord)
+        Loop While found > -1 AndAlso (found > 0 AndAlso Char.IsLetterOrDigit(all(found - 1)) OrElse found + str.Length < all.Length AndAlso Char.IsLetterOrDigit(all(found + str.Length)))
+        Return found
     End Function
 
     ' Under Mono EnableAutoDragDrop starts no drag. As Windows does, a press inside the selection
