@@ -203,6 +203,9 @@ Partial Public Class RibbonForm
                         MoveNode(draggedNode, Nothing, oNode)
                     End If
                 ElseIf e.Effect = DragDropEffects.Copy Then
+                    ' save current node info before NodeAdded stores the copy and clears the editor
+                    SaveNode(Navigator1.SelectedNode)
+                    _nodeChanged = True
                     ' create a new node in at the copy location
                     Dim CopyNode As Node = New Node(oNode)
                     ' get the dragged node (source)

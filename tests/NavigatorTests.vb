@@ -117,8 +117,7 @@ Public Class NavigatorTests
 
     ''' <summary>
     ''' The mouse drags through Mono's drag and drop, the editor's selection included (the drop on
-    ''' Item3 is on the selected item). Mono reports no keys in a drag, so the Alt copy goes through
-    ''' the navigator's own drop.
+    ''' Item3 is on the selected item), and with Alt held copies the shown item, just typed in.
     ''' </summary>
     <Fact>
     Public Sub DraggedTextMakesItemsAndDraggedItemsMoveOrCopy()
@@ -138,14 +137,16 @@ Public Class NavigatorTests
                    DragText(main, 0, 4, Row(main, 0, -1))
                    DragText(main, 0, 2, Row(main, 0, 99))
                    item1.Select()
-                   Dim e As New DragEventArgs(New DataObject("PureComponents.Navigator.Node", item1), 1 Or 32, Row(main, 1, 0).X, Row(main, 1, 0).Y, DragDropEffects.All, DragDropEffects.None)
-                   For Each raise As String In {"OnDragEnter", "OnDragDrop"}
-                       GetType(Navigator).GetMethod(raise, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main.Navigator1, {e})
-                   Next
+                   main.ContentBox.Select(0, 0)
+                   main.ContentBox.SelectedText = "Typed: "
+                   ' Section2's rows: Item3, Child, Item2, Item2a, Item1.
+                   Drag(Row(main, 1, 4), Row(main, 1, 0), "alt")
+                   Assert.Equal("Typed: Text of Item1", main.ContentBox.Text.TrimEnd())
                    Save(main, file)
                End Sub, Projects.Sample())
         Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
-        Assert.Equal({"Text of", "3", "em", "It", "Text of Item1|Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
+        Assert.Equal({"Text of", "3", "em", "It", "Typed: Text of Item1|Typed: Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
+        Assert.Empty(New ProjectData(file).NodeDataTable.Select("Caption IS NULL"))
     End Sub
 
     <Fact>
@@ -279,10 +280,10 @@ Public Class NavigatorTests
         Return menu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text.Replace("&", "") = text)
     End Function
 
-    ''' <summary>Drags with the left button from one point to another.</summary>
-    Private Shared Sub Drag(ByVal from As Point, ByVal [to] As Point)
-        Mouse(from, "mousedown 1")
-        Mouse(New Point(from.X, from.Y + 8), String.Format("sleep 0.3 mousemove {0} {1} sleep 0.3 mousemove {0} {2} sleep 0.3 mouseup 1", [to].X, [to].Y, [to].Y + 1))
+    ''' <summary>Drags with the left button from one point to another, holding a key (xdotool's name) if one is given.</summary>
+    Private Shared Sub Drag(ByVal from As Point, ByVal [to] As Point, Optional ByVal key As String = Nothing)
+        Mouse(from, If(key Is Nothing, "", "keydown " & key & " ") & "mousedown 1")
+        Mouse(New Point(from.X, from.Y + 8), String.Format("sleep 0.3 mousemove {0} {1} sleep 0.3 mousemove {0} {2} sleep 0.3 mouseup 1", [to].X, [to].Y, [to].Y + 1) & If(key Is Nothing, "", " keyup " & key))
     End Sub
 
     ''' <summary>Selects the editor's text at start, length and drags it with the mouse to a point.</summary>

@@ -431,6 +431,18 @@ Namespace PureComponents.Navigator
             If r IsNot Nothing AndAlso r.Node IsNot Nothing AndAlso Not ExpanderBounds(r).Contains(e.Location) Then RaiseEvent NodeMouseDblClick(e, r.Node)
         End Sub
 
+        ''' <summary>
+        ''' Mono builds every DragEventArgs with KeyState 0, whatever is held. The drag events get a
+        ''' copy with the key state of the keys and buttons held, as Windows sets it: left button 1,
+        ''' right 2, Shift 4, Ctrl 8, middle 16, Alt 32. The copy's Effect is handed back to Mono's.
+        ''' </summary>
+        Private Shared Function Keyed(ByVal e As DragEventArgs) As DragEventArgs
+            Dim state As Integer = If((MouseButtons And MouseButtons.Left) <> 0, 1, 0) Or If((MouseButtons And MouseButtons.Right) <> 0, 2, 0) Or
+                If((ModifierKeys And Keys.Shift) <> 0, 4, 0) Or If((ModifierKeys And Keys.Control) <> 0, 8, 0) Or
+                If((MouseButtons And MouseButtons.Middle) <> 0, 16, 0) Or If((ModifierKeys And Keys.Alt) <> 0, 32, 0)
+            Return New DragEventArgs(e.Data, state, e.X, e.Y, e.AllowedEffect, e.Effect)
+        End Function
+
         ''' <summary>Raises the drag enter of the group or node under the pointer.</summary>
         Private Sub DragEnterItem(ByVal e As DragEventArgs)
             Dim r As Row = HitTest(PointToClient(New Point(e.X, e.Y)))
@@ -440,24 +452,30 @@ Namespace PureComponents.Navigator
         End Sub
 
         Protected Overrides Sub OnDragEnter(ByVal e As DragEventArgs)
-            DragEnterItem(e)
-            MyBase.OnDragEnter(e)
+            Dim k As DragEventArgs = Keyed(e)
+            DragEnterItem(k)
+            MyBase.OnDragEnter(k)
+            e.Effect = k.Effect
         End Sub
 
         ''' <summary>Raises the item drag enter again whenever the pointer reaches another group or node.</summary>
         Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
-            If ItemOf(HitTest(PointToClient(New Point(e.X, e.Y)))) IsNot _dragItem Then DragEnterItem(e)
-            MyBase.OnDragOver(e)
+            Dim k As DragEventArgs = Keyed(e)
+            If ItemOf(HitTest(PointToClient(New Point(e.X, e.Y)))) IsNot _dragItem Then DragEnterItem(k)
+            MyBase.OnDragOver(k)
+            e.Effect = k.Effect
         End Sub
 
         ''' <summary>The drop on the group or node under the pointer is raised before the control's own DragDrop.</summary>
         Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
+            Dim k As DragEventArgs = Keyed(e)
             Dim r As Row = HitTest(PointToClient(New Point(e.X, e.Y)))
             _dragItem = Nothing
             If r IsNot Nothing Then
-                If r.Node Is Nothing Then RaiseEvent GroupDragDrop(e, r.Group) Else RaiseEvent NodeDragDrop(e, r.Node)
+                If r.Node Is Nothing Then RaiseEvent GroupDragDrop(k, r.Group) Else RaiseEvent NodeDragDrop(k, r.Node)
             End If
-            MyBase.OnDragDrop(e)
+            MyBase.OnDragDrop(k)
+            e.Effect = k.Effect
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
