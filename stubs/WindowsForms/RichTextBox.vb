@@ -47,19 +47,40 @@ Public Class RichTextBox
             Return MyBase.Rtf
         End Get
         Set(ByVal value As String)
-            Dim body As String = value.TrimEnd().TrimEnd("}"c).TrimEnd()
-            If body.EndsWith("\par") Then value = value.Remove(body.Length - 4, 4)
-            MyBase.Rtf = value
-            MendRuns(value)
+            Read(value)
             ClearUndo()
             OnTextChanged(EventArgs.Empty)
         End Set
     End Property
 
+    Private Sub Read(ByVal value As String)
+        If ClosingPar(value) >= 0 Then value = value.Remove(ClosingPar(value), 4)
+        MyBase.Rtf = value
+        MendRuns(value)
+    End Sub
+
+    ' Mono pastes RTF as it sets SelectedRtf (below), and left an empty line after the text; RTF is
+    ' pasted here through SelectedRtf.
+    Public Shadows Sub Paste()
+        Dim data As IDataObject = Clipboard.GetDataObject()
+        If data IsNot Nothing AndAlso data.GetDataPresent(DataFormats.Rtf) Then
+            SelectedRtf = CStr(data.GetData(DataFormats.Rtf))
+        Else
+            MyBase.Paste()
+        End If
+    End Sub
+
+    ' Where the closing \par of an RTF stands, or -1.
+    Private Shared Function ClosingPar(ByVal rtf As String) As Integer
+        Dim body As String = rtf.TrimEnd().TrimEnd("}"c).TrimEnd()
+        Return If(body.EndsWith("\par"), body.Length - 4, -1)
+    End Function
+
     ' Mono writes no closing \par for a selection that ends in a line break before the end of the
-    ' text, so that line break was read back as the closing \par; it is written here. Setting SelectedRtf, Mono puts
-    ' the lines after the first on new lines below the selection's line, and keeps the closing
-    ' \par's line; here the RTF's text takes the selection's place, and each run its font.
+    ' text, so that line break was read back as the closing \par; it is written here. Setting
+    ' SelectedRtf, Mono puts the lines after the first on new lines below the selection's line; here
+    ' the RTF's text takes the selection's place, and each run its font. As Mono does, the closing
+    ' \par is a line break only where the RTF is added at the end of the text.
     Public Shadows Property SelectedRtf As String
         Get
             Dim value As String = MyBase.SelectedRtf
@@ -68,7 +89,7 @@ Public Class RichTextBox
         End Get
         Set(ByVal value As String)
             Dim source As New RichTextBox With {.Rtf = value}
-            Dim text As String = source.Text
+            Dim text As String = source.Text & If(SelectionLength = 0 AndAlso SelectionStart = TextLength AndAlso ClosingPar(value) >= 0, vbLf, "")
             Dim start As Integer = SelectionStart
             _restoring = True
             MyBase.SelectedText = text
@@ -271,10 +292,7 @@ Public Class RichTextBox
         other.Push(_current)
         Dim before As String = MyBase.Text
         _restoring = True
-        MyBase.Rtf = content(0)
-        ' Mono's RTF reader adds an empty line for the closing \par.
-        MyBase.Select(content(1).Length, TextLength - content(1).Length)
-        MyBase.SelectedText = ""
+        Read(content(0))
         _restoring = False
         _current = New String() {MyBase.Rtf, MyBase.Text}
         Dim after As String = _current(1)
