@@ -100,6 +100,37 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub StylesOverLineEndsChangeOnlyTheSelectionAndShownTextGainsNoLines()
+        Dim file As String = Projects.Sample("Item1")
+        Const text As String = "the target place for" & vbLf & "line is here now" & vbLf & "end"
+        Const styled As String = "----bbbbbb-iiiiiiiii|ii--iBBiiiiiiiii|---"
+        Ui.Run(Sub(main)
+                   Dim box As RichTextBoxAdvanced = main.ContentBox
+                   box.Text = text
+                   box.Select(4, 6)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   box.Select(26, 2)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   ShowItem1Again(main)
+                   ' One font over a line end ("place for", "li"), then mixed styles up to one.
+                   box.Select(11, 12)
+                   Press(box, "ctrl+i")
+                   box.Select(25, 13)
+                   main.ItalicRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal(styled, Styles(box))
+                   ShowItem1Again(main)
+                   ShowItem1Again(main)
+                   Assert.Equal(text, box.Text)
+                   Assert.Equal(styled, Styles(box))
+                   Press(box, "ctrl+s")
+               End Sub, file)
+        Ui.Run(Sub(main)
+                   Assert.Equal(text, main.ContentBox.Text)
+                   Assert.Equal(styled, Styles(main.ContentBox))
+               End Sub, file)
+    End Sub
+
+    <Fact>
     Public Sub AFontPickedInTheFontDialogIsMarkedKeptAcrossItemsAndSaved()
         Dim file As String = Projects.Sample("Item1")
         Ui.Run(Sub(main)
@@ -422,8 +453,7 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' Selects Item2 and then Item1 again, so Item1 is saved and shown from its saved RTF, which
-    ''' has a second, empty line.
+    ''' Selects Item2 and then Item1 again, so Item1 is saved and shown from its saved RTF.
     ''' </summary>
     Private Shared Sub ShowItem1Again(ByVal main As RibbonForm)
         main.Navigator1.Groups(0).Nodes(1).Select()
@@ -431,15 +461,15 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>
-    ''' The style of each character of the text up to its trailing line breaks: b(old), i(talic),
-    ''' u(nderline), or - for none.
+    ''' The style of each character of the text up to its trailing line breaks: B(old italic),
+    ''' b(old), i(talic), u(nderline), or - for none; | for a line break.
     ''' </summary>
     Private Shared Function Styles(ByVal box As RichTextBoxAdvanced) As String
         Dim result As String = ""
         For i As Integer = 0 To box.Text.TrimEnd().Length - 1
             box.Select(i, 1)
             Dim f As Font = box.SelectionFont
-            result &= If(f.Bold, "b", If(f.Italic, "i", If(f.Underline, "u", "-")))
+            result &= If(box.Text(i) = vbLf, "|", If(f.Bold AndAlso f.Italic, "B", If(f.Bold, "b", If(f.Italic, "i", If(f.Underline, "u", "-")))))
         Next
         Return result
     End Function

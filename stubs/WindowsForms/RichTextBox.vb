@@ -1,7 +1,8 @@
 ' Stand-in for Windows Forms' RichTextBox members that fail under Mono as WriterPad uses them,
-' compiled into WriterPad: the Text and Rtf setters, SelectionFont, LoadFile, the undo history
-' (Undo with Ctrl+Z, Redo, CanUndo, CanRedo, ClearUndo), SelectAll with Ctrl+A, Find and the drag
-' that EnableAutoDragDrop starts. Everything else is Windows Forms' own.
+' compiled into WriterPad: the Text and Rtf setters, SelectedRtf, Paste, SelectionFont,
+' SelectionLength, LoadFile, the undo history (Undo with Ctrl+Z, Redo, CanUndo, CanRedo,
+' ClearUndo), SelectAll with Ctrl+A, Find and the drag that EnableAutoDragDrop starts. Everything
+' else is Windows Forms' own.
 Public Class RichTextBox
     Inherits Global.System.Windows.Forms.RichTextBox
 
@@ -118,8 +119,7 @@ Public Class RichTextBox
 
     ' Under Mono setting SelectionFont raises no TextChanged, where Windows raises it for a change
     ' of character format, so the change was never marked or saved. For a selection that reaches
-    ' over a line end it also changes the character after the selection, whose font is put back, and
-    ' on a selection's last line end it leaves an extra \par; the line ends at its end are left out.
+    ' over a line end it also changes the character after the selection, whose font is put back.
     ' Mono's getter reads a selection length that it keeps apart and that typing, clicks and keys
     ' leave stale, and finds the selection's end on its first line: it gave the font before a
     ' selection, or of the character before the last of a line, or threw NullReferenceException
@@ -145,17 +145,15 @@ Public Class RichTextBox
             Return MyBase.SelectionFont
         End Get
         Set(ByVal value As Font)
-            Dim start As Integer = SelectionStart
-            Dim text As String = SelectedText
-            Dim length As Integer = text.TrimEnd(vbLf(0)).Length
-            Dim kept As Font = If(text.Substring(0, length).Contains(vbLf) AndAlso start + length < TextLength AndAlso MyBase.Text(start + length) <> vbLf, FontAt(start + length), Nothing)
-            If text.Length > length Then MyBase.Select(start, length)
-            If length > 0 OrElse text = "" Then MyBase.SelectionFont = value
+            Dim after As Integer = SelectionStart + SelectionLength
+            Dim kept As Font = If(SelectedText.Contains(vbLf) AndAlso after < TextLength AndAlso MyBase.Text(after) <> vbLf, FontAt(after), Nothing)
+            MyBase.SelectionFont = value
             If kept IsNot Nothing Then
-                MyBase.Select(start + length, 1)
+                Dim start As Integer = SelectionStart
+                MyBase.Select(after, 1)
                 MyBase.SelectionFont = kept
+                MyBase.Select(start, after - start)
             End If
-            If text.Length > length OrElse kept IsNot Nothing Then MyBase.Select(start, text.Length)
             OnTextChanged(EventArgs.Empty)
         End Set
     End Property
@@ -179,7 +177,7 @@ Public Class RichTextBox
     Private Sub MendRuns(ByVal rtf As String)
         Dim names As New Dictionary(Of Integer, String)
         Dim lines As New List(Of List(Of Object())) From {New List(Of Object())}
-        Dim format() As Object = {0, 24, FontStyle.Regular, ""}
+        Dim format() As Object = {Nothing, Nothing, FontStyle.Regular, ""}
         Dim saved As New Stack(Of Object())
         Dim starts As Boolean = False
         Dim fallback As Integer = 0
@@ -204,7 +202,7 @@ Public Class RichTextBox
             ElseIf word = "par" OrElse word = "line" Then
                 lines.Add(New List(Of Object()))
             ElseIf word = "plain" Then
-                format = {format(0), 24, FontStyle.Regular, ""}
+                format = {format(0), Nothing, FontStyle.Regular, ""}
             ElseIf word = "f" OrElse word = "fs" Then
                 format(If(word = "f", 0, 1)) = number
             ElseIf word = "b" OrElse word = "i" OrElse word = "ul" OrElse word = "ulnone" OrElse word = "strike" Then
@@ -220,20 +218,27 @@ Public Class RichTextBox
         Next
         Dim texts() As String = MyBase.Text.Split(vbLf)
         Dim start As Integer = 0
+        Dim selected() As Integer = {SelectionStart, SelectionLength}
         For line As Integer = 0 To Math.Min(texts.Length, lines.Count) - 1
             Dim chars As List(Of Object()) = lines(line)
             If chars.Count = texts(line).Length Then
                 Dim from As Integer = 0
                 For i As Integer = 1 To chars.Count
                     If i = chars.Count OrElse Not chars(i).Take(3).SequenceEqual(chars(from).Take(3)) Then
-                        MyBase.Select(start + from, i - from)
-                        MyBase.SelectionFont = New Font(If(names.ContainsKey(chars(from)(0)), names(chars(from)(0)), Font.Name), CSng(chars(from)(1) / 2), CType(chars(from)(2), FontStyle))
+                        ' What the RTF leaves unnamed keeps the font that Mono read.
+                        Dim read As Font = FontAt(start + from)
+                        Dim font As New Font(If(names.ContainsKey(If(chars(from)(0), -1)), names(If(chars(from)(0), -1)), read.Name), If(chars(from)(1) Is Nothing, read.Size, CSng(chars(from)(1) / 2)), CType(chars(from)(2), FontStyle))
+                        If Not font.Equals(read) Then
+                            MyBase.Select(start + from, i - from)
+                            MyBase.SelectionFont = font
+                        End If
                         from = i
                     End If
                 Next
             End If
             start += texts(line).Length + 1
         Next
+        MyBase.Select(selected(0), selected(1))
     End Sub
 
     ' Mono counts each line end in a selection as two characters, where Text, Select and
