@@ -12,7 +12,8 @@ Public Class RichTextBox
     ' Mono's own undo gives back the wrong text once the text has more than one line, as each shown
     ' item has: a range that Cut, Paste or SelectedText removed or inserted comes back one character
     ' off. The box keeps its own history instead, of the content ({Rtf, Text}) before each change
-    ' of the text or its format, so each change, a typed character too, is one step.
+    ' of the text or its format, so each change, a typed character too, is one step. A box never
+    ' shown (a scratch or export box) keeps none.
     Private ReadOnly _undo As New Stack(Of String())
     Private ReadOnly _redo As New Stack(Of String())
     Private _current As String()
@@ -128,18 +129,22 @@ Public Class RichTextBox
     Private Shared ReadOnly _selectionLength As Reflection.FieldInfo = GetType(TextBoxBase).GetField("selection_length", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
     Private Shared ReadOnly _document As Reflection.FieldInfo = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
     Private Shared ReadOnly _charIndexToLineTag As Reflection.MethodInfo = _document.FieldType.GetMethod("CharIndexToLineTag", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-    Private Shared ReadOnly _tags As Reflection.FieldInfo = _document.FieldType.Assembly.GetType("System.Windows.Forms.Line").GetField("tags", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
 
     Public Shadows Property SelectionFont As Font
         Get
             Dim font As Font = Nothing
-            For i As Integer = SelectionStart To SelectionStart + SelectionLength - 1
+            Dim last As Integer = SelectionStart + SelectionLength
+            Dim i As Integer = SelectionStart
+            Do While i < last
+                Dim after As Integer
+                Dim read As Font = FontAt(i, after)
                 If font Is Nothing Then
-                    font = FontAt(i)
-                ElseIf Not font.Equals(FontAt(i)) Then
+                    font = read
+                ElseIf Not font.Equals(read) Then
                     Return Nothing
                 End If
-            Next
+                i = Math.Max(i + 1, after)
+            Loop
             If font IsNot Nothing Then Return font
             _selectionLength.SetValue(Me, 0)
             Return MyBase.SelectionFont
@@ -158,15 +163,17 @@ Public Class RichTextBox
         End Set
     End Property
 
-    ' The font of the character at index: the first of its line's tags that reaches past it (a tag
-    ' may be empty; a line's last tag holds its line end too).
-    Private Function FontAt(ByVal index As Integer) As Font
+    ' The font of the character at index: the first tag from the one that Mono finds there that
+    ' reaches past it (Mono may find an empty tag, or the one ending there; a line's last tag holds
+    ' its line end too); after is the index past that tag.
+    Private Function FontAt(ByVal index As Integer, Optional ByRef after As Integer = 0) As Font
         Dim found() As Object = {index, Nothing, Nothing, 0}
         _charIndexToLineTag.Invoke(_document.GetValue(Me), found)
-        Dim tag As Object = _tags.GetValue(found(1))
+        Dim tag As Object = found(2)
         Do While tag.Start - 1 + tag.Length <= found(3) AndAlso tag.Next IsNot Nothing
             tag = tag.Next
         Loop
+        after = index + tag.Start - 1 + tag.Length - found(3)
         Return tag.Font
     End Function
 
@@ -253,7 +260,7 @@ Public Class RichTextBox
     End Property
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-        If Not _restoring Then
+        If Not _restoring AndAlso IsHandleCreated Then
             Dim rtf As String = MyBase.Rtf
             If rtf <> _current(0) Then
                 _undo.Push(_current)
