@@ -40,6 +40,18 @@ Public Class EditorTests
                    box.Select(0, 6)
                    main.DeleteRibbonButtonGroupItem.PerformClick()
                    Assert.Equal("of tem1.", box.Text.TrimEnd())
+                   ' Pasted, a copy from inside a line brings no line break, and one ending in a line break keeps it.
+                   box.Select(0, 3)
+                   main.CopyRibbonButtonGroupItem.PerformClick()
+                   box.Select(box.TextLength, 0)
+                   main.PasteRibbonButton.PerformClick()
+                   Assert.Equal("of tem1.of ", box.Text)
+                   box.Text = "ab" & vbLf & "cd"
+                   box.Select(0, 3)
+                   main.CopyRibbonButtonGroupItem.PerformClick()
+                   box.Select(0, 0)
+                   main.PasteRibbonButton.PerformClick()
+                   Assert.Equal("ab" & vbLf & "ab" & vbLf & "cd", box.Text)
                End Sub, Projects.Sample("Item1"))
     End Sub
 
@@ -335,23 +347,23 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub WholeWordFindsAWordBeforePunctuationButNotInsideAnother()
+    Public Sub FindFindsAMatchAfterItsOwnFirstLetterAndWholeWordAWordBeforePunctuationButNotInsideAnother()
         Ui.Run(Sub(main)
-                   main.ContentBox.Text = "the cat sat, the Cat, category"
-                   For Each matchCase As Boolean In {False, True}
+                   main.ContentBox.Text = "the cat sat, the Cat, category, ccat"
+                   For pass As Integer = 0 To 2
                        main.FindRibbonButtonGroupItem.PerformClick()
                        Dim dialog As FindReplaceDialog = Finder()
                        dialog.txtFind.Text = "Cat"
                        dialog.chkBeginning.Checked = True
-                       dialog.chkMatchCase.Checked = matchCase
-                       dialog.chkMatchWord.Checked = True
+                       dialog.chkMatchCase.Checked = (pass = 1)
+                       dialog.chkMatchWord.Checked = (pass < 2)
                        Dim found As String = ""
                        Ui.Expect("End of Document", "OK")
                        Do
                            dialog.btnFind.PerformClick()
                            If Not dialog.IsDisposed Then found &= main.ContentBox.SelectedText & main.ContentBox.SelectionStart & " "
                        Loop Until dialog.IsDisposed
-                       Assert.Equal(If(matchCase, "Cat17 ", "cat4 Cat17 "), found)
+                       Assert.Equal({"cat4 Cat17 ", "Cat17 ", "cat4 Cat17 cat22 cat33 "}(pass), found)
                    Next
                End Sub, Projects.Sample("Item1"))
     End Sub

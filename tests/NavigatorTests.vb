@@ -142,10 +142,12 @@ Public Class NavigatorTests
                    ' Section2's rows: Item3, Child, Item2, Item2a, Item1.
                    Drag(Row(main, 1, 4), Row(main, 1, 0), "alt")
                    Assert.Equal("Typed: Text of Item1", main.ContentBox.Text.TrimEnd())
+                   ' Alt+drag onto itself copies Item3 under Item3.
+                   Drag(Row(main, 1, 0), Row(main, 1, 0), "alt")
                    Save(main, file)
                End Sub, Projects.Sample())
-        Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
-        Assert.Equal({"Text of", "3", "em", "It", "Typed: Text of Item1|Typed: Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
+        Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item3, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
+        Assert.Equal({"Text of|Text of", "3", "em", "It", "Typed: Text of Item1|Typed: Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
         Assert.Empty(New ProjectData(file).NodeDataTable.Select("Caption IS NULL"))
     End Sub
 

@@ -303,7 +303,13 @@ Namespace PureComponents.Navigator
             item._owner = Nothing
         End Sub
 
+        ' As in a tree control, a node asked to go inside itself or one of its descendants stays.
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Node)
+            Dim p As Node = ParentNode
+            Do Until p Is Nothing
+                If p Is item Then Return
+                p = p.Parent
+            Loop
             Detach(item)
             MyBase.InsertItem(Math.Min(index, Count), item)
             item._owner = Me

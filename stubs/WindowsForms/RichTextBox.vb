@@ -62,11 +62,12 @@ Public Class RichTextBox
     End Sub
 
     ' Mono pastes RTF as it sets SelectedRtf (below), and left an empty line after the text; RTF is
-    ' pasted here through SelectedRtf.
+    ' pasted here as SelectedRtf is set. Mono's Copy writes a closing \par after a selection inside a
+    ' line and none after one that ends in a line break, so the copied text tells which it was.
     Public Shadows Sub Paste()
         Dim data As IDataObject = Clipboard.GetDataObject()
         If data IsNot Nothing AndAlso data.GetDataPresent(DataFormats.Rtf) Then
-            SelectedRtf = CStr(data.GetData(DataFormats.Rtf))
+            Insert(CStr(data.GetData(DataFormats.Rtf)), CStr(data.GetData(DataFormats.Text)))
         Else
             MyBase.Paste()
         End If
@@ -90,26 +91,34 @@ Public Class RichTextBox
             Return value
         End Get
         Set(ByVal value As String)
-            Dim source As New RichTextBox With {.Rtf = value}
-            Dim text As String = source.Text & If(SelectionLength = 0 AndAlso SelectionStart = TextLength AndAlso ClosingPar(value) >= 0, vbLf, "")
-            Dim start As Integer = SelectionStart
-            _restoring = True
-            MyBase.SelectedText = text
-            Dim from As Integer = 0
-            For i As Integer = 1 To text.Length
-                If i = text.Length OrElse text(i) = vbLf OrElse text(i - 1) = vbLf OrElse Not source.FontAt(i).Equals(source.FontAt(from)) Then
-                    If text(from) <> vbLf Then
-                        MyBase.Select(start + from, i - from)
-                        MyBase.SelectionFont = source.FontAt(from)
-                    End If
-                    from = i
-                End If
-            Next
-            _restoring = False
-            MyBase.Select(start + text.Length, 0)
-            OnTextChanged(EventArgs.Empty)
+            Insert(value, Nothing)
         End Set
     End Property
+
+    ' Puts the RTF's text in the selection's place, with a line break after it where the copied
+    ' text, if given, has one more.
+    Private Sub Insert(ByVal value As String, ByVal copied As String)
+        Dim source As New RichTextBox With {.Rtf = value}
+        Dim lineEnd As Boolean = SelectionLength = 0 AndAlso SelectionStart = TextLength AndAlso ClosingPar(value) >= 0
+        If copied IsNot Nothing Then lineEnd = (copied = source.Text & vbLf)
+        Dim text As String = source.Text & If(lineEnd, vbLf, "")
+        Dim start As Integer = SelectionStart
+        _restoring = True
+        MyBase.SelectedText = text
+        Dim from As Integer = 0
+        For i As Integer = 1 To text.Length
+            If i = text.Length OrElse text(i) = vbLf OrElse text(i - 1) = vbLf OrElse Not source.FontAt(i).Equals(source.FontAt(from)) Then
+                If text(from) <> vbLf Then
+                    MyBase.Select(start + from, i - from)
+                    MyBase.SelectionFont = source.FontAt(from)
+                End If
+                from = i
+            End If
+        Next
+        _restoring = False
+        MyBase.Select(start + text.Length, 0)
+        OnTextChanged(EventArgs.Empty)
+    End Sub
 
     ' Under Mono LoadFile of an RTF file raises no TextChanged (a plain-text file does), where
     ' Windows raises it, so an imported file was not marked changed.
@@ -339,19 +348,25 @@ Public Class RichTextBox
         End If
     End Sub
 
-    ' Under Mono Find throws IndexOutOfRangeException from its own code for an empty string; this
-    ' answers "not found". With WholeWord Mono takes a punctuation mark after a word as part of
-    ' it, so "cat," is never found; here, as on Windows, a word is bounded by anything that is not
-    ' a letter or digit.
+    ' Under Mono Find misses a match that follows its own first letter ("cat" in "ccat"), throws
+    ' IndexOutOfRangeException from its own code for an empty string, and with WholeWord takes a
+    ' punctuation mark after a word as part of it, so "cat," is never found. Here the text is
+    ' searched as on Windows, a word bounded by anything that is not a letter or digit, and the
+    ' match is selected.
     Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal [end] As Integer, ByVal options As RichTextBoxFinds) As Integer
         If str = "" Then Return -1
-        If (options And RichTextBoxFinds.WholeWord) = 0 Then Return MyBase.Find(str, start, [end], options)
         Dim all As String = MyBase.Text
         Dim found As Integer = start - 1
         Do
-            found = MyBase.Find(str, found + 1, [end], options And Not RichTextBoxFinds.WholeWord)
-        Loop While found > -1 AndAlso (found > 0 AndAlso Char.IsLetterOrDigit(all(found - 1)) OrElse found + str.Length < all.Length AndAlso Char.IsLetterOrDigit(all(found + str.Length)))
+            found = all.IndexOf(str, found + 1, If((options And RichTextBoxFinds.MatchCase) = 0, StringComparison.OrdinalIgnoreCase, StringComparison.Ordinal))
+        Loop While found > -1 AndAlso (options And RichTextBoxFinds.WholeWord) <> 0 AndAlso (found > 0 AndAlso Char.IsLetterOrDigit(all(found - 1)) OrElse found + str.Length < all.Length AndAlso Char.IsLetterOrDigit(all(found + str.Length)))
+        If found = -1 OrElse found + str.Length > [end] Then Return -1
+        [Select](found, str.Length)
         Return found
+    End Function
+
+    Public Overloads Function Find(ByVal str As String, ByVal start As Integer, ByVal options As RichTextBoxFinds) As Integer
+        Return Find(str, start, TextLength, options)
     End Function
 
     ' Under Mono EnableAutoDragDrop starts no drag. As Windows does, a press inside the selection
