@@ -232,6 +232,7 @@ Partial Public Class RibbonForm
             groupInfo.Index = oGroup.Index
             groupInfo.Save()
             _groupChanged = False
+            SetChanged(True)
         Catch ex As Exception
             Throw
         End Try
@@ -248,6 +249,7 @@ Partial Public Class RibbonForm
                 nodeInfo.ParentId = -1
             End If
             nodeInfo.Save()
+            SetChanged(True)
         Catch ex As Exception
             Throw
         End Try

@@ -93,6 +93,13 @@ Public Class EditorTests
         Const styled As String = "bbbbbuuuiiiii"
         Ui.Run(Sub(main)
                    Dim box As RichTextBoxAdvanced = main.ContentBox
+                   ' Bold on "t of", from plain into the bold "of It", leaves "em1" after it plain.
+                   main.Navigator1.Groups(0).Nodes(1).Select()
+                   box.Select(5, 5)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   box.Select(3, 4)
+                   main.BoldRibbonButtonGroupItem.PerformClick()
+                   Assert.Equal("---bb--bbb---", Styles(box))
                    ShowItem1Again(main)
                    box.Select(0, 8)
                    main.BoldRibbonButtonGroupItem.PerformClick()

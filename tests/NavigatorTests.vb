@@ -92,6 +92,18 @@ Public Class NavigatorTests
     End Sub
 
     <Fact>
+    Public Sub AMovedItemOrSectionMarksTheProjectChanged()
+        Ui.Run(Sub(main)
+                   Assert.DoesNotContain("*", main.Ribbon1.Text)
+                   ItemMenu(main.Navigator1.SelectedNode, "Move Down")
+                   Assert.EndsWith("*", main.Ribbon1.Text)
+                   Ui.Press(main, "ctrl+s")
+                   SectionMenu(main, 0, "d")
+                   Assert.EndsWith("*", main.Ribbon1.Text)
+               End Sub, Projects.Sample("Item1"))
+    End Sub
+
+    <Fact>
     Public Sub SelectingAnItemKeepsTheEditedTextAndShowsTheSelectedOne()
         Dim file As String = Projects.NewPath("saved.wxp")
         Ui.Run(Sub(main)
@@ -142,11 +154,14 @@ Public Class NavigatorTests
                    ' Section2's rows: Item3, Child, Item2, Item2a, Item1.
                    Drag(Row(main, 1, 4), Row(main, 1, 0), "alt")
                    Assert.Equal("Typed: Text of Item1", main.ContentBox.Text.TrimEnd())
-                   ' Alt+drag onto itself copies Item3 under Item3.
+                   ' Alt+drag onto itself copies Item3 under Item3, which keeps its children when
+                   ' it then moves to Section1.
                    Drag(Row(main, 1, 0), Row(main, 1, 0), "alt")
+                   Drag(Row(main, 1, 0), Row(main, 0, -1))
+                   Assert.Equal("Section1: Top, Loose, Item3 (Child, Item1, Item3) | Section2: Item2 (Item2a, Item1)", Projects.Outline(main))
                    Save(main, file)
                End Sub, Projects.Sample())
-        Assert.Equal("Section1: Top, Loose | Section2: Item3 (Child, Item3, Item1), Item2 (Item2a, Item1)", Projects.Outline(file))
+        Assert.Equal("Section1: Top, Loose, Item3 (Child, Item1, Item3) | Section2: Item2 (Item2a, Item1)", Projects.Outline(file))
         Assert.Equal({"Text of|Text of", "3", "em", "It", "Typed: Text of Item1|Typed: Text of Item1"}, PlainTexts(file, "Item3", "Child", "Top", "Loose", "Item1"))
         Assert.Empty(New ProjectData(file).NodeDataTable.Select("Caption IS NULL"))
     End Sub

@@ -244,7 +244,7 @@ Namespace PureComponents.Navigator
 
     ''' <summary>
     ''' The nodes of a group, of a node, or standalone (New NodeCollection). Adding a node takes it
-    ''' out of the collection it was in.
+    ''' out of a standalone collection it was in; one that stands in a navigator stays there.
     ''' </summary>
     Public Class NodeCollection
         Inherits Collection(Of Node)
@@ -303,8 +303,10 @@ Namespace PureComponents.Navigator
             item._owner = Nothing
         End Sub
 
-        ' As in a tree control, a node asked to go inside itself or one of its descendants stays.
+        ' As in a tree control, a node asked to go inside itself or one of its descendants stays, and
+        ' so does one that stands in another collection of a navigator until it is removed there.
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Node)
+            If item._owner IsNot Nothing AndAlso item._owner IsNot Me AndAlso item._owner.Navigator IsNot Nothing Then Return
             Dim p As Node = ParentNode
             Do Until p Is Nothing
                 If p Is item Then Return

@@ -96,13 +96,19 @@ Public Class RichTextBox
     End Property
 
     ' Puts the RTF's text in the selection's place, with a line break after it where the copied
-    ' text, if given, has one more.
+    ' text, if given, has one more. Mono's replacement of a range that ends inside a run gave the
+    ' rest of the line that run's font, so the rest of the line keeps its fonts here.
     Private Sub Insert(ByVal value As String, ByVal copied As String)
         Dim source As New RichTextBox With {.Rtf = value}
         Dim lineEnd As Boolean = SelectionLength = 0 AndAlso SelectionStart = TextLength AndAlso ClosingPar(value) >= 0
         If copied IsNot Nothing Then lineEnd = (copied = source.Text & vbLf)
         Dim text As String = source.Text & If(lineEnd, vbLf, "")
         Dim start As Integer = SelectionStart
+        Dim all As String = MyBase.Text
+        Dim rest As New List(Of Font)
+        Do While start + SelectionLength + rest.Count < all.Length AndAlso all(start + SelectionLength + rest.Count) <> vbLf
+            rest.Add(FontAt(start + SelectionLength + rest.Count))
+        Loop
         _restoring = True
         MyBase.SelectedText = text
         Dim from As Integer = 0
@@ -115,6 +121,16 @@ Public Class RichTextBox
                 from = i
             End If
         Next
+        Dim kept As Integer = 0
+        Do While kept < rest.Count
+            Dim length As Integer = 1
+            Do While kept + length < rest.Count AndAlso rest(kept + length).Equals(rest(kept))
+                length += 1
+            Loop
+            MyBase.Select(start + text.Length + kept, length)
+            MyBase.SelectionFont = rest(kept)
+            kept += length
+        Loop
         _restoring = False
         MyBase.Select(start + text.Length, 0)
         OnTextChanged(EventArgs.Empty)
