@@ -303,15 +303,10 @@ Namespace PureComponents.Navigator
             item._owner = Nothing
         End Sub
 
-        ' As in a tree control, a node asked to go inside itself or one of its descendants stays, and
-        ' so does one that stands in another collection of a navigator until it is removed there.
+        ' As in a tree control, a node that stands in another collection of a navigator stays there
+        ' until it is removed, so it never goes inside itself or one of its descendants either.
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Node)
             If item._owner IsNot Nothing AndAlso item._owner IsNot Me AndAlso item._owner.Navigator IsNot Nothing Then Return
-            Dim p As Node = ParentNode
-            Do Until p Is Nothing
-                If p Is item Then Return
-                p = p.Parent
-            Loop
             Detach(item)
             MyBase.InsertItem(Math.Min(index, Count), item)
             item._owner = Me

@@ -104,33 +104,29 @@ Public Class RichTextBox
         If copied IsNot Nothing Then lineEnd = (copied = source.Text & vbLf)
         Dim text As String = source.Text & If(lineEnd, vbLf, "")
         Dim start As Integer = SelectionStart
+        ' The font of each character of the text (Nothing at a line break), then of the line's rest.
+        Dim fonts As New List(Of Font)
+        For i As Integer = 0 To text.Length - 1
+            fonts.Add(If(text(i) = vbLf, Nothing, source.FontAt(i)))
+        Next
         Dim all As String = MyBase.Text
-        Dim rest As New List(Of Font)
-        Do While start + SelectionLength + rest.Count < all.Length AndAlso all(start + SelectionLength + rest.Count) <> vbLf
-            rest.Add(FontAt(start + SelectionLength + rest.Count))
+        Dim after As Integer = start + SelectionLength
+        Do While after < all.Length AndAlso all(after) <> vbLf
+            fonts.Add(FontAt(after))
+            after += 1
         Loop
         _restoring = True
         MyBase.SelectedText = text
         Dim from As Integer = 0
-        For i As Integer = 1 To text.Length
-            If i = text.Length OrElse text(i) = vbLf OrElse text(i - 1) = vbLf OrElse Not source.FontAt(i).Equals(source.FontAt(from)) Then
-                If text(from) <> vbLf Then
+        For i As Integer = 1 To fonts.Count
+            If i = fonts.Count OrElse Not Object.Equals(fonts(i), fonts(from)) Then
+                If fonts(from) IsNot Nothing Then
                     MyBase.Select(start + from, i - from)
-                    MyBase.SelectionFont = source.FontAt(from)
+                    MyBase.SelectionFont = fonts(from)
                 End If
                 from = i
             End If
         Next
-        Dim kept As Integer = 0
-        Do While kept < rest.Count
-            Dim length As Integer = 1
-            Do While kept + length < rest.Count AndAlso rest(kept + length).Equals(rest(kept))
-                length += 1
-            Loop
-            MyBase.Select(start + text.Length + kept, length)
-            MyBase.SelectionFont = rest(kept)
-            kept += length
-        Loop
         _restoring = False
         MyBase.Select(start + text.Length, 0)
         OnTextChanged(EventArgs.Empty)
