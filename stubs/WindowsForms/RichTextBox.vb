@@ -1,8 +1,8 @@
 ' Stand-in for Windows Forms' RichTextBox members that fail under Mono as WriterPad uses them,
 ' compiled into WriterPad: the Text and Rtf setters, SelectedRtf, Paste, SelectionFont,
-' SelectionLength, LoadFile, the undo history (Undo with Ctrl+Z, Redo, CanUndo, CanRedo,
-' ClearUndo), SelectAll with Ctrl+A, Find and the drag that EnableAutoDragDrop starts. Everything
-' else is Windows Forms' own.
+' SelectionLength, the drawing after a change of the selection, LoadFile, the undo history (Undo
+' with Ctrl+Z, Redo, CanUndo, CanRedo, ClearUndo), SelectAll with Ctrl+A, Find and the drag that
+' EnableAutoDragDrop starts. Everything else is Windows Forms' own.
 Public Class RichTextBox
     Inherits Global.System.Windows.Forms.RichTextBox
 
@@ -279,6 +279,15 @@ Public Class RichTextBox
             MyBase.SelectionLength = value
         End Set
     End Property
+
+    ' Mono draws a run below its line's box when a run of a larger font shares the line, and after a
+    ' change of the selection or the text it draws only the boxes of the lines that it touched, so
+    ' the run's underline and the feet of its letters kept what was drawn before until the window
+    ' was drawn again whole. The box is drawn again whole.
+    Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
+        Invalidate()
+        MyBase.OnSelectionChanged(e)
+    End Sub
 
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
         If Not _restoring AndAlso IsHandleCreated Then
