@@ -72,7 +72,8 @@ Public Class FindReplaceDialog
     Private Sub btnReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReplace.Click
         _searchText = txtFind.Text
         _main.SearchText = _searchText
-        Me.Replace()
+        ' When no match is left, Replace's Find has shown the end message and closed the dialog.
+        If Me.Replace() = -1 Then Return
         ' After replacing, Find moves on from the stored group and node, past the replaced text.
         _textStart = -1
         Me.Find()
@@ -184,12 +185,13 @@ Public Class FindReplaceDialog
     End Function
 
     ''' <summary>
-    ''' An empty replacement text does nothing. The current selection is replaced when it equals the
-    ''' search text; otherwise the next match is found and replaced. Returns 0 after replacing the
-    ''' selection, -1 when no match remains, and otherwise the Integer default of 0.
+    ''' An empty search text does nothing, and an empty replacement deletes the match. The current
+    ''' selection is replaced when it equals the search text; otherwise the next match is found and
+    ''' replaced. Returns 0 after replacing the selection, -1 when no match remains, and otherwise
+    ''' the Integer default of 0.
     ''' </summary>
     Private Function Replace() As Integer
-        If txtReplace.Text.Length > 0 Then
+        If _searchText.Length > 0 Then
             ' Case is ignored in this comparison regardless of the Match Case option.
             If _main.ContentBox.SelectedText.Length > 0 And _main.ContentBox.SelectedText.ToLower = _searchText.ToLower Then
                 _main.ContentBox.SelectedText = txtReplace.Text

@@ -35,9 +35,8 @@ Public Class GroupData
 
     Public Property Index() As Integer
         Get
-            ' Reading a null Index writes -1 back into the row, which marks an Unchanged row as
-            ' Modified.
-            If _GroupRow("Index") Is DBNull.Value Then _GroupRow("Index") = -1
+            ' A null Index reads as -1. The row is not written, so an Unchanged row stays so.
+            If _GroupRow("Index") Is DBNull.Value Then Return -1
             Return _GroupRow("Index")
         End Get
         Set(ByVal Value As Integer)
@@ -47,9 +46,8 @@ Public Class GroupData
 
     Public Property Text() As String
         Get
-            ' Reading a null Text stores String.Empty in the row, so a read can make HasChanges
-            ' true.
-            If _GroupRow("Text") Is DBNull.Value Then _GroupRow("Text") = String.Empty
+            ' A null Text reads as String.Empty, and the row is not written.
+            If _GroupRow("Text") Is DBNull.Value Then Return String.Empty
             Return _GroupRow("Text")
         End Get
         Set(ByVal Value As String)
@@ -59,7 +57,7 @@ Public Class GroupData
 
     Public Property Description() As String
         Get
-            If _GroupRow("Description") Is DBNull.Value Then _GroupRow("Description") = String.Empty
+            If _GroupRow("Description") Is DBNull.Value Then Return String.Empty
             Return _GroupRow("Description")
         End Get
         Set(ByVal Value As String)

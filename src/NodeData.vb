@@ -35,11 +35,10 @@ Public Class NodeData
 
     Public Property Index() As Integer
         Get
-            ' Reading a null field stores a default into the row (-1 here, String.Empty for the
-            ' text fields). That write marks an unchanged row Modified, so a plain read can turn
-            ' HasChanges true.
+            ' A null field reads as a default (-1 here, String.Empty for the text fields). The row
+            ' is not written, so a plain read leaves HasChanges as it was.
             If _NodeRow("Index") Is DBNull.Value Then
-                _NodeRow("Index") = -1
+                Return -1
             End If
             Index = CInt(_NodeRow("Index"))
         End Get
@@ -51,7 +50,7 @@ Public Class NodeData
     Public Property Level() As Integer
         Get
             If _NodeRow("Level") Is DBNull.Value Then
-                _NodeRow("Level") = -1
+                Return -1
             End If
             Level = CInt(_NodeRow("Level"))
         End Get
@@ -63,7 +62,7 @@ Public Class NodeData
     Public Property ParentId() As Integer
         Get
             If _NodeRow("ParentId") Is DBNull.Value Then
-                _NodeRow("ParentId") = -1
+                Return -1
             End If
             ParentId = CInt(_NodeRow("ParentId"))
         End Get
@@ -75,7 +74,7 @@ Public Class NodeData
     Public Property Key() As String
         Get
             If _NodeRow("Key") Is DBNull.Value Then
-                _NodeRow("Key") = String.Empty
+                Return String.Empty
             End If
             Key = _NodeRow("Key").ToString
         End Get
@@ -87,7 +86,7 @@ Public Class NodeData
     Public Property Caption() As String
         Get
             If _NodeRow("Caption") Is DBNull.Value Then
-                _NodeRow("Caption") = String.Empty
+                Return String.Empty
             End If
             Caption = _NodeRow("Caption").ToString
         End Get
@@ -99,7 +98,7 @@ Public Class NodeData
     Public Property Content() As String
         Get
             If _NodeRow("Content") Is DBNull.Value Then
-                _NodeRow("Content") = String.Empty
+                Return String.Empty
             End If
             Content = _NodeRow("Content").ToString
         End Get

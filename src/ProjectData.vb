@@ -59,10 +59,10 @@ Public Class ProjectData ' compileable
 
     Public Property Title() As String
         Get
-            ' Replacing DBNull with an empty string writes to the row. Reading a null Title
-            ' therefore marks the row modified and makes HasChanges True.
+            ' A null Title reads as an empty string. The row is not written, so a read leaves
+            ' HasChanges as it was.
             If _DocumentDataTable.Rows(0)("Title") Is DBNull.Value Then
-                _DocumentDataTable.Rows(0)("Title") = String.Empty
+                Return String.Empty
             End If
             Return CStr(_DocumentDataTable.Rows(0)("Title"))
         End Get
@@ -75,7 +75,7 @@ Public Class ProjectData ' compileable
     Public Property Author() As String
         Get
             If _DocumentDataTable.Rows(0)("Author") Is DBNull.Value Then
-                _DocumentDataTable.Rows(0)("Author") = String.Empty
+                Return String.Empty
             End If
             Return CStr(_DocumentDataTable.Rows(0)("Author"))
         End Get
@@ -87,7 +87,7 @@ Public Class ProjectData ' compileable
     Public Property Description() As String
         Get
             If _DocumentDataTable.Rows(0)("Description") Is DBNull.Value Then
-                _DocumentDataTable.Rows(0)("Description") = String.Empty
+                Return String.Empty
             End If
             Return CStr(_DocumentDataTable.Rows(0)("Description"))
         End Get
@@ -124,9 +124,9 @@ Public Class ProjectData ' compileable
     Public Property LastSelectedNodeId() As Integer
         Get
             If _DocumentDataTable.Rows(0)("LastSelectedNodeId") Is DBNull.Value Then
-                ' A null value becomes -1, the same value the blank document's default row
-                ' holds. Like the getters above, this read marks the row modified.
-                _DocumentDataTable.Rows(0)("LastSelectedNodeId") = -1
+                ' A null value reads as -1, the same value the blank document's default row
+                ' holds. Like the getters above, this read leaves the row unchanged.
+                Return -1
             End If
             Return CType(_DocumentDataTable.Rows(0)("LastSelectedNodeId"), Integer)
         End Get
@@ -323,7 +323,9 @@ Public Class ProjectData ' compileable
     Protected Overloads Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
 
-            ' This expects the DataSet and all three table fields to be set.
+            ' This expects the DataSet and all three table fields to be set. A second Dispose
+            ' finds them Nothing and does nothing.
+            If _DocumentDataSet Is Nothing Then Return
             _DocumentDataSet.Dispose()
             _DocumentDataSet = Nothing
 
@@ -469,8 +471,9 @@ Public Class ProjectData ' compileable
 
 #Region " If they want to open an existing WriterPad document, read it in, otherwise create a new one "
 
-                ' This reads the inline schema and data that SaveFile writes with WriteSchema.
-                _DocumentDataSet.ReadXml(filePath, XmlReadMode.ReadSchema)
+                ' This reads the data that SaveFile writes into the tables built above. Their
+                ' inline schema is skipped, as reading it would add the same tables again.
+                _DocumentDataSet.ReadXml(filePath, XmlReadMode.IgnoreSchema)
                 ' XML of another kind reads no document row, which every property needs.
                 If _DocumentDataTable.Rows.Count = 0 Then Throw New DataException(filePath & " holds no WriterPad project.")
 
@@ -513,8 +516,8 @@ Public Class ProjectData ' compileable
         Try
 
             ' Nothing is written to disk here. Rows are only marked unchanged, and only when
-            ' _HasChanges is set.
-            If _DocumentDataSet IsNot Nothing AndAlso _HasChanges Then
+            ' the DataSet has changes.
+            If _DocumentDataSet IsNot Nothing AndAlso _DocumentDataSet.HasChanges Then
 
                 _DocumentDataSet.AcceptChanges()
 
@@ -570,7 +573,14 @@ Public Class ProjectData ' compileable
 
         Try
 
-            Return Me
+            ' The copy has its own DataSet and tables, so changing or disposing one project
+            ' leaves the other as it was.
+            Dim projectCopy As ProjectData = CType(Me.MemberwiseClone(), ProjectData)
+            projectCopy.ProjectDataSet = _DocumentDataSet.Copy()
+            projectCopy.DocumentDataTable = projectCopy.ProjectDataSet.Tables("WriterPadDocument")
+            projectCopy.GroupDataTable = projectCopy.ProjectDataSet.Tables("Group")
+            projectCopy.NodeDataTable = projectCopy.ProjectDataSet.Tables("Node")
+            Return projectCopy
 
         Catch ex As Exception
 

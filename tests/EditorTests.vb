@@ -411,6 +411,15 @@ Public Class EditorTests
                    Assert.Equal("4 occurances of 'Text' replaced.", message)
                    main.Navigator1.Groups(0).Nodes(0).Select()
                    Assert.Equal("Texts of Items1", main.ContentBox.Text.TrimEnd())
+                   ' An empty replacement deletes each match.
+                   Press(main.ContentBox, "ctrl+h")
+                   dialog = Finder()
+                   dialog.txtFind.Text = " of"
+                   Ui.Expect("End of Document", "OK")
+                   Ui.Expect("Replace All", "OK")
+                   dialog.btnReplaceAll.PerformClick()
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Assert.Equal("Texts Items1", main.ContentBox.Text.TrimEnd())
                End Sub, Projects.Sample("Item1"))
     End Sub
 

@@ -44,4 +44,16 @@ Public Class RulesTests
         Assert.Equal({"Item3"}, reopened.NodeDataTable.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Caption"))))
     End Sub
 
+    <Fact>
+    Public Sub ACopyOfAProjectChangesAndIsDisposedApartFromIt()
+        Dim data As New ProjectData(Projects.Sample())
+        Dim other As ProjectData = data.Copy()
+        other.Title = "Copy"
+        other.Dispose()
+        Assert.Equal("Sample", data.Title)
+        Assert.Equal("Section2", data.Groups(1).Text)
+        data.Dispose()
+        data.Dispose()
+    End Sub
+
 End Class
