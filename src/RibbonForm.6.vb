@@ -361,11 +361,12 @@ Public Class RichTextBoxAdvanced
                 'If not, we are going to try and preserve the font formatting before appending it
 
             ElseIf isHeader = True Then
-                ' A header gets a line break before and after it.
+                ' A header gets a line break before and after it, and is bold: ChangeStyle toggles,
+                ' so the second call turns bold off again for the text that follows.
                 Me.AppendText(vbCrLf)
                 Me.ChangeStyle(FontStyle.Bold)
                 Me.AppendText(rtf)
-                Me.ChangeStyle(FontStyle.Regular)
+                Me.ChangeStyle(FontStyle.Bold)
                 Me.AppendText(vbCrLf)
             Else
                 Me.AppendText(rtf + vbCrLf)

@@ -193,6 +193,12 @@ Public Class ProjectFileTests
         Assert.Equal("SECTION1|Item1|Text of Item1|Item2|Text of Item2|Item2a|Text of Item2a|SECTION2|Item3|Text of Item3", lines(headed))
         Dim box As New RichTextBox With {.Rtf = File.ReadAllText(rtf)}
         Assert.Equal(File.ReadAllText(headed).Replace(vbCrLf, vbLf).Trim(), box.Text.Trim())
+        ' The captions are bold, and the text after them is not.
+        Dim bold = Function(w As String)
+                       box.Select(box.Text.IndexOf(w), w.Length)
+                       Return box.SelectionFont IsNot Nothing AndAlso box.SelectionFont.Bold
+                   End Function
+        Assert.Equal({True, True, False}, {"SECTION2", "Item3", "Text of Item3"}.Select(bold))
     End Sub
 
     <Fact>
