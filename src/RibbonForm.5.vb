@@ -117,12 +117,13 @@ Partial Public Class RibbonForm
 
             'If there is a current project open, prompt the user to save it if it has changed
             If _appChanged Then
-                ' Yes saves and then continues. No discards the changes and makes ContentBox be
-                ' cleared below. Cancel, or closing the box, returns with the current project left
-                ' as it is.
+                ' Yes saves and then continues, unless the save was cancelled. No discards the
+                ' changes and makes ContentBox be cleared below. Cancel, or closing the box, returns
+                ' with the current project left as it is.
                 Select Case MessageBox.Show("Do you want to save the current project first? If you continue without saving, all unsaved changes will be lost", "Save Current Project?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                     Case DialogResult.Yes
                         SaveProjectData(FileAction.Save)
+                        If _appChanged Then Return
                     Case DialogResult.No
                         'Do not save
                         isFromRecent = True
@@ -255,10 +256,10 @@ Partial Public Class RibbonForm
         If Not _projectData Is Nothing Then
             If _appChanged Then
                 ' Yes saves and No closes without saving. Cancel, or closing the box, leaves the
-                ' project open as it is.
+                ' project open as it is, and so does a save that was cancelled.
                 Dim result As DialogResult = MessageBox.Show("Do you want to save the current project first? If you continue without saving, all unsaved changes will be lost", "Save Current Project?", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 If result = DialogResult.Yes Then SaveProjectData(FileAction.Save)
-                If result = DialogResult.Cancel Then Return
+                If result = DialogResult.Cancel OrElse (result = DialogResult.Yes AndAlso _appChanged) Then Return
             End If
 
             ' The project is cleared before its reference is dropped. The navigator and editor are
