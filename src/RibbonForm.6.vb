@@ -281,7 +281,7 @@ Public Class RichTextBoxAdvanced
 
     Inherits RichTextBox
 
-    Private Const RTF_HEADER As String = "\rtf1\ansi\ansicpg1252\deff0"
+    Private Const RTF_HEADER As String = "{\rtf1\ansi\ansicpg1252\deff0"
     Private Const RTF_DOC_PRE As String = "\viewkind4\uc1\pard\lang1033\f0\fs24"
     Private Const RTF_DOC_POST As String = "}"
     Private Const RTF_FONT_DEFAULT As String = "{\fonttbl{\f0\fnil\fcharset0 Times New Roman;}}"
@@ -431,12 +431,13 @@ Public Class RichTextBoxAdvanced
                 Throw New ArgumentNullException("text")
             End If
             Dim sb As New System.Text.StringBuilder
-            ' The header contains "\rtf1\", so AppendRtf takes the RTF path for the built string.
+            ' The header contains "\rtf1\", so InsertRtf puts the built string in the selection's
+            ' place.
             sb.Append(RTF_HEADER)
             sb.Append("{\fonttbl{\f0\fnil\fcharset0 " & Me.SelectionFont.Name & ";}}")
             sb.Append(GetDocumentArea(text, Me.SelectionFont))
             Dim newRtf As String = sb.ToString
-            Me.AppendRtf(newRtf)
+            Me.InsertRtf(newRtf)
         Catch ex As Exception
             Throw
         End Try
@@ -465,8 +466,9 @@ Public Class RichTextBoxAdvanced
             ' RTF font sizes are in half-points: 12 pt gives \fs24, and 10.5 pt gives \fs21.
             sb.Append(CInt(Math.Round(2 * font.SizeInPoints)).ToString)
             sb.Append(" ")
-            ' Only CRLF pairs become \par; a lone CR or LF is left as it is.
-            sb.Append(text.Replace(vbCrLf, "\par"))
+            ' Backslashes and braces are escaped, and CRLF pairs become \par with the space that
+            ' ends the control word; a lone CR or LF is left as it is.
+            sb.Append(text.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}").Replace(vbCrLf, "\par "))
             If font.Bold Then
                 sb.Append("\b0")
             End If
