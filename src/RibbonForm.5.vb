@@ -225,8 +225,9 @@ Partial Public Class RibbonForm
 
             ReloadMru()
 
-            ' For None and New, ContentBox is cleared only when the user answered No above.
-            If isFromRecent Then
+            ' For None, ContentBox is cleared only when the user answered No above; a new project
+            ' always starts with an empty ContentBox.
+            If isFromRecent OrElse action = FileAction.New Then
                 ContentBox.Clear()
             End If
 
