@@ -99,6 +99,7 @@ Partial Public Class RibbonForm
                 _includeHeaders = dialog.IncludeHeaders
 
             End If
+            dialog.Dispose()
 
         Catch ex As Exception
             Throw
@@ -245,7 +246,7 @@ Partial Public Class RibbonForm
             ' Only Open and Template failures are reported to the user. A failure while opening a
             ' recent file under any other action goes up to the caller.
             If action = FileAction.Open Or action = FileAction.Template Then
-                MessageBox.Show("The file you were trying to open is either corrupt or incompatible with this version of WriterPad.", "Could Not Open File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                MessageBox.Show(Me, "The file you were trying to open is either corrupt or incompatible with this version of WriterPad.", "Could Not Open File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Else
                 Throw
             End If
@@ -418,14 +419,14 @@ Partial Public Class RibbonForm
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                 file = SaveFileDialog1.FileName
 
-                ' EndsWith here is case-sensitive. A name ending in ".RTF" or in any other
-                ' extension writes nothing.
-                If file.EndsWith(".rtf") Then
+                ' EndsWith here ignores case. A name ending in any other extension writes nothing.
+                If file.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.RichText)
-                ElseIf file.EndsWith(".txt") Then
+                ElseIf file.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.PlainText)
                 End If
             End If
+            content.Dispose()
 
 
         Catch ex As Exception
@@ -451,6 +452,7 @@ Partial Public Class RibbonForm
                 ' This always writes plain text, whatever extension was chosen.
                 content.SaveFile(file, RichTextBoxStreamType.PlainText)
             End If
+            content.Dispose()
         Catch ex As Exception
             Throw
         End Try
@@ -514,12 +516,13 @@ Partial Public Class RibbonForm
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                 file = SaveFileDialog1.FileName
 
-                If file.EndsWith(".rtf") Then
+                If file.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.RichText)
-                ElseIf file.EndsWith(".txt") Then
+                ElseIf file.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.PlainText)
                 End If
             End If
+            content.Dispose()
 
 
         Catch ex As Exception
@@ -677,12 +680,13 @@ Partial Public Class RibbonForm
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
                 file = SaveFileDialog1.FileName
 
-                If file.EndsWith(".rtf") Then
+                If file.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.RichText)
-                ElseIf file.EndsWith(".txt") Then
+                ElseIf file.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
                     content.SaveFile(file, RichTextBoxStreamType.PlainText)
                 End If
             End If
+            content.Dispose()
 
 
         Catch ex As Exception
@@ -834,6 +838,7 @@ Partial Public Class RibbonForm
                         ContentBox.Paste()
                     End If
                 End If
+                dialog.Dispose()
             End If
 
         Catch ex As Exception
@@ -883,6 +888,7 @@ Partial Public Class RibbonForm
                         ContentBox.Paste()
                     End If
                 End If
+                dialog.Dispose()
             End If
 
         Catch ex As Exception
@@ -976,7 +982,8 @@ Partial Public Class RibbonForm
                 Next
             Next
 
-            Return rtbContent.Rtf
+            GetAllContent = rtbContent.Rtf
+            rtbContent.Dispose()
 
         Catch ex As Exception
             Throw

@@ -118,6 +118,7 @@ Partial Public Class RibbonForm
             ' The returned string is a full RTF document, so the caller's AppendRtf inserts it
             ' with its formatting intact.
             AppendNodeContent = oContent.Rtf
+            oContent.Dispose()
         Catch ex As Exception
             Throw
         End Try
@@ -141,6 +142,7 @@ Partial Public Class RibbonForm
                 oContent.AppendRtf(Me.AppendNodeContent(includeCaptions, oChildNode))
             Next
             AppendNodeContent = oContent.Rtf
+            oContent.Dispose()
         Catch ex As Exception
             Throw
         End Try
@@ -173,11 +175,11 @@ Partial Public Class RibbonForm
             ' Cancel in the item dialog adds no item, and the selected one keeps its text.
             If Me.Navigator1.SelectedNode Is selectedNode Then Exit Sub
         End If
-        ' Extension matching is case-sensitive. A name ending in neither ".txt" nor ".rtf" loads
+        ' Extension matching ignores case. A name ending in neither ".txt" nor ".rtf" loads
         ' nothing, yet the content is still marked as changed.
-        If filename.EndsWith(".txt") Then
+        If filename.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
             ContentBox.LoadFile(filename, RichTextBoxStreamType.PlainText)
-        ElseIf filename.EndsWith(".rtf") Then
+        ElseIf filename.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase) Then
             Me.ContentBox.LoadFile(filename)
         End If
         _contentChanged = True
@@ -201,10 +203,10 @@ Partial Public Class RibbonForm
         End Select
         ' This overload appends to the current text instead of replacing it. RTF files go through
         ' AppendRtf, which inserts them as RTF only if they contain "\rtf1\".
-        If filename.EndsWith(".txt") Then
+        If filename.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
             oContent = My.Computer.FileSystem.ReadAllText(filename)
             ContentBox.AppendText(oContent)
-        ElseIf filename.EndsWith(".rtf") Then
+        ElseIf filename.EndsWith(".rtf", StringComparison.OrdinalIgnoreCase) Then
             oContent = My.Computer.FileSystem.ReadAllText(filename)
             ContentBox.AppendRtf(oContent)
         End If
@@ -237,6 +239,7 @@ Partial Public Class RibbonForm
         Else
             e.HasMorePages = False
         End If
+        rtb.Dispose()
     End Sub
 
     Private Sub PrintGroup1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintGroup1.BeginPrint
@@ -254,6 +257,7 @@ Partial Public Class RibbonForm
         Else
             e.HasMorePages = False
         End If
+        rtb.Dispose()
     End Sub
 
     Private Sub PrintNode1_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintNode1.BeginPrint
@@ -271,6 +275,7 @@ Partial Public Class RibbonForm
         Else
             e.HasMorePages = False
         End If
+        rtb.Dispose()
     End Sub
 
 #End Region
