@@ -86,6 +86,11 @@ Partial Public Class RibbonForm
                 Select Case MessageBox.Show("Do you want to save your project? Unsaved changes will be lost when WriterPad exits.", "Save Project", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     Case DialogResult.Yes
                         Me.SaveProjectData(FileAction.Save)
+                        ' A save that was cancelled keeps the form open, as Cancel does.
+                        If _appChanged Then
+                            e.Cancel = True
+                            Return
+                        End If
                     Case DialogResult.No
                         'Do Nothing
                     Case Else
