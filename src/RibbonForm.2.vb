@@ -291,11 +291,13 @@ Partial Public Class RibbonForm
         If Not _dragDropHandled Then
             If e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf) Then
                 Dim droppedText As String = CStr(e.Data.GetData(DataFormats.Rtf))
+                ' Plain text (no RTF format) becomes RTF in the editor's font.
+                If droppedText Is Nothing Then droppedText = New RichTextBox With {.Font = Me.ContentBox.Font, .Text = CStr(e.Data.GetData(DataFormats.Text))}.Rtf
                 ' Dropped RTF equal to the editor's current selection means the text was dragged
-                ' out of this editor. Cutting it makes the drag a move, and the flags make the
-                ' source node get saved without that text.
-                If droppedText = Me.ContentBox.SelectedRtf Then
-                    Me.ContentBox.Cut()
+                ' out of this editor. On a move it is removed there (the clipboard is left alone),
+                ' and the flags make the source node get saved without that text.
+                If e.Effect = DragDropEffects.Move And droppedText = Me.ContentBox.SelectedRtf Then
+                    Me.ContentBox.SelectedText = ""
                     _contentChanged = True
                     _nodeChanged = True
                 End If
@@ -347,8 +349,9 @@ Partial Public Class RibbonForm
     Private Sub Navigator1_GroupDragDrop(ByVal e As System.Windows.Forms.DragEventArgs, ByVal oGroup As PureComponents.Navigator.Group) Handles Navigator1.GroupDragDrop
         If e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf) Then
             Dim droppedText As String = CStr(e.Data.GetData(DataFormats.Rtf))
-            If droppedText = Me.ContentBox.SelectedRtf Then
-                Me.ContentBox.Cut()
+            If droppedText Is Nothing Then droppedText = New RichTextBox With {.Font = Me.ContentBox.Font, .Text = CStr(e.Data.GetData(DataFormats.Text))}.Rtf
+            If e.Effect = DragDropEffects.Move And droppedText = Me.ContentBox.SelectedRtf Then
+                Me.ContentBox.SelectedText = ""
                 _contentChanged = True
                 _nodeChanged = True
             End If

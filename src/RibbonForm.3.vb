@@ -173,12 +173,14 @@ Partial Public Class RibbonForm
             If (e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf)) Then
                 ' get the text to pass to the grandchild node
                 Dim _text As String = CType(e.Data.GetData(DataFormats.Rtf), String)
-                ' if the text is the selected rtf remove it
-                If _text = ContentBox.SelectedRtf Then
+                ' plain text (no rtf format) becomes rtf in the editor's font
+                If _text Is Nothing Then _text = New RichTextBox With {.Font = ContentBox.Font, .Text = CType(e.Data.GetData(DataFormats.Text), String)}.Rtf
+                ' if the text is the selected rtf and the drop is a move, remove it
+                If e.Effect = DragDropEffects.Move And _text = ContentBox.SelectedRtf Then
                     ' A dropped RTF equal to the current selection means the drag started in
-                    ' ContentBox, so the selection is cut to make the drop a move instead of a
-                    ' duplicate, and both change flags record the edit.
-                    ContentBox.Cut()
+                    ' ContentBox, so on a move the selection is removed (the clipboard is left
+                    ' alone) instead of duplicated, and both change flags record the edit.
+                    ContentBox.SelectedText = ""
                     _contentChanged = True
                     _nodeChanged = True
                 End If
@@ -193,12 +195,15 @@ Partial Public Class RibbonForm
             ElseIf (e.Data.GetDataPresent("PureComponents.Navigator.Node")) Then
                 ' sibling or child node
                 If e.Effect = DragDropEffects.Move Then
-                    ' The descendant test is by text: the move is refused whenever the target's
-                    ' FullPath contains the dragged node's Text as a substring of any label in the
-                    ' path.
+                    ' The move is refused when the target is the dragged node or one of its
+                    ' descendants: the walk up from the target meets the dragged node.
                     Dim draggedNode As Node = e.Data.GetData("PureComponents.Navigator.Node")
                     ' dont drop the  node on a descendant node
-                    If oNode.FullPath.Contains(draggedNode.Text) = False Then
+                    Dim ancestor As Node = oNode
+                    Do Until ancestor Is Nothing OrElse ancestor Is draggedNode
+                        ancestor = ancestor.Parent
+                    Loop
+                    If ancestor Is Nothing Then
                         ' handled sibling or child move
                         MoveNode(draggedNode, Nothing, oNode)
                     End If
@@ -414,12 +419,11 @@ Partial Public Class RibbonForm
             If ContentBox.SelectedRtf.Length > 0 Then
                 Dim data As New DataObject
                 data.SetData(DataFormats.Rtf, ContentBox.SelectedRtf)
-                ' make sure we can cut
-                ContentBox.DoDragDrop(data, DragDropEffects.All)
-                ' DoDragDrop returns once the drop ends, and the selection is then cut from this
-                ' box whatever effect the drop returned, so dragged text is moved out; Cut also
-                ' replaces the clipboard contents.
-                ContentBox.Cut()
+                ' DoDragDrop returns once the drop ends; only a move takes the selection out of
+                ' this box, and the clipboard is left alone.
+                If ContentBox.DoDragDrop(data, DragDropEffects.All) = DragDropEffects.Move Then
+                    ContentBox.SelectedText = ""
+                End If
             End If
             ' Reset after every recorded press so each press starts at most one drag.
             _mouseDown = False
@@ -576,14 +580,17 @@ Partial Public Class RibbonForm
         Try
             ' The recent files menu shows shortened names, so the full path is looked up by the
             ' clicked index in MruList, not by the shown text.
-            If _mruManager.MruList.Count < e.Index - 1 Then
+            If _mruManager.MruList.Count <= e.Index Then
                 Return
             End If
             fileName = TryCast(_mruManager.MruList(e.Index), String)
             LoadProjectData(FileAction.None, fileName)
-        Catch
-            ' Any failure while opening drops that entry from the list and saves the list. If the
-            ' lookup itself fails, fileName is still empty when Remove runs.
+        Catch ex As Exception
+            ' Any failure while opening drops that entry from the list and saves the list. A
+            ' missing file has been reported already; any other failure is reported here.
+            If Not TypeOf ex Is IO.FileNotFoundException Then
+                MessageBox.Show("The file you were trying to open is either corrupt or incompatible with this version of WriterPad.", "Could Not Open File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
             _mruManager.Remove(fileName)
             _mruManager.Save()
         End Try

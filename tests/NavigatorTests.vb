@@ -83,6 +83,9 @@ Public Class NavigatorTests
                    ItemMenu(section1(0), "Move to Bottom")
                    ItemMenu(section1(1), "Move Up")
                    ItemMenu(section1(2), "Move to Right")
+                   ' Saved before, a child moved out to its section is saved there by the move itself.
+                   section1(1).Nodes(0).Select()
+                   Ui.Press(main, "ctrl+s")
                    ItemMenu(section1(1).Nodes(0), "Move to Left")
                    Save(main, file)
                End Sub, Projects.Sample())
@@ -192,13 +195,25 @@ Public Class NavigatorTests
                    Ui.Expect("Edit Section", "Cancel")
                    main.AddGroupRibbonButton.PerformClick()
                    Assert.Equal("Text of Item1", main.ContentBox.Text.TrimEnd())
-                   ' Editor text dragged onto Item2 moves there as its child.
+                   ' Editor text dragged onto Item2 moves there as its child; with Alt it is copied.
+                   ' The clipboard stays as it was.
+                   System.Windows.Forms.Clipboard.SetText("Kept")
                    Ui.ExpectCaption("Edit Item", "Dropped")
                    DragText(main, 0, 4, Row(main, 0, 1))
+                   main.Navigator1.Groups(0).Nodes(0).Select()
+                   Ui.ExpectCaption("Edit Item", "Copied")
+                   DragText(main, 1, 2, Row(main, 0, 1), "alt")
+                   Assert.Equal("Kept", System.Windows.Forms.Clipboard.GetText())
+                   ' Plain text from elsewhere (no RTF) dropped on an item, below the items, on a section.
+                   AddHandler main.ContentBox.MouseMove, Sub(s, e) If e.Button = MouseButtons.Left Then main.ContentBox.DoDragDrop(New DataObject(DataFormats.Text, "Plain"), DragDropEffects.Copy Or DragDropEffects.Move)
+                   For Each target As Point In {Row(main, 0, 0), Row(main, 0, 99), Row(main, 0, -1)}
+                       Ui.ExpectCaption("Edit Item", "P")
+                       Drag(main.ContentBox.PointToScreen(New Point(200, 100)), target)
+                   Next
                    Save(main, file)
                End Sub, Projects.Sample("Item1"))
-        Assert.Equal("Section1: Item1, Item2 (Item2a, Dropped) | Section2: Item3", Projects.Outline(file))
-        Assert.Equal({" of Item1", "Text of Item2", "Text"}, PlainTexts(file, "Item1", "Item2", "Dropped"))
+        Assert.Equal("Section1: Item1 (P), Item2 (Item2a, Dropped, Copied), P, P | Section2: Item3", Projects.Outline(file))
+        Assert.Equal({" of Item1", "Text of Item2", "Text", "of", "Plain|Plain|Plain"}, PlainTexts(file, "Item1", "Item2", "Dropped", "Copied", "P"))
     End Sub
 
     <Fact>
@@ -303,11 +318,11 @@ Public Class NavigatorTests
         Mouse(New Point(from.X, from.Y + 8), String.Format("sleep 0.3 mousemove {0} {1} sleep 0.3 mousemove {0} {2} sleep 0.3 mouseup 1", [to].X, [to].Y, [to].Y + 1) & If(key Is Nothing, "", " keyup " & key))
     End Sub
 
-    ''' <summary>Selects the editor's text at start, length and drags it with the mouse to a point.</summary>
-    Private Shared Sub DragText(ByVal main As RibbonForm, ByVal start As Integer, ByVal length As Integer, ByVal [to] As Point)
+    ''' <summary>Selects the editor's text at start, length and drags it with the mouse to a point, holding a key if one is given.</summary>
+    Private Shared Sub DragText(ByVal main As RibbonForm, ByVal start As Integer, ByVal length As Integer, ByVal [to] As Point, Optional ByVal key As String = Nothing)
         main.ContentBox.Select(start, length)
         Dim from As Point = main.ContentBox.PointToScreen(main.ContentBox.GetPositionFromCharIndex(start + 1))
-        Drag(New Point(from.X, from.Y + 5), [to])
+        Drag(New Point(from.X, from.Y + 5), [to], key)
     End Sub
 
     Private Shared Sub Save(ByVal main As RibbonForm, ByVal file As String)

@@ -87,6 +87,7 @@ Public Class ProjectFileTests
                    Ui.Expect("Save Current Project?", "No")
                    Ui.MenuClick(main, MRUManager.GetDisplayName(good, 50))
                    Assert.Equal("Section1: Item1, Item2 (Item2a) | Section2: Item3", Projects.Outline(main))
+                   Ui.Expect("Could Not Open File", "OK")
                    Ui.MenuClick(main, MRUManager.GetDisplayName(bad, 50))
                    Assert.DoesNotContain(MRUManager.GetDisplayName(bad, 50), main.Ribbon1.ApplicationButton.RecentFiles)
                    ' A file that is gone is said so, and the open project stays.
