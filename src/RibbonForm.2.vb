@@ -291,8 +291,7 @@ Partial Public Class RibbonForm
         If Not _dragDropHandled Then
             If e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf) Then
                 Dim droppedText As String = CStr(e.Data.GetData(DataFormats.Rtf))
-                ' Plain text (no RTF format) becomes RTF in the editor's font.
-                If droppedText Is Nothing Then droppedText = New RichTextBox With {.Font = Me.ContentBox.Font, .Text = CStr(e.Data.GetData(DataFormats.Text))}.Rtf
+                If droppedText Is Nothing Then droppedText = Me.PlainTextAsRtf(CStr(e.Data.GetData(DataFormats.Text)))
                 ' Dropped RTF equal to the editor's current selection means the text was dragged
                 ' out of this editor. On a move it is removed there (the clipboard is left alone),
                 ' and the flags make the source node get saved without that text.
@@ -336,6 +335,15 @@ Partial Public Class RibbonForm
     Private Sub Navigator1_GroupMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs, ByVal oGroup As PureComponents.Navigator.Group) Handles Navigator1.GroupMouseMove
     End Sub
 
+    ''' <summary>
+    ''' Dropped plain text, which has no RTF format, as RTF in the editor's font.
+    ''' </summary>
+    Private Function PlainTextAsRtf(ByVal text As String) As String
+        Dim plain As New RichTextBox With {.Font = Me.ContentBox.Font, .Text = text}
+        PlainTextAsRtf = plain.Rtf
+        plain.Dispose()
+    End Function
+
     Private Sub Navigator1_GroupDragEnter(ByVal e As System.Windows.Forms.DragEventArgs, ByVal oGroup As PureComponents.Navigator.Group) Handles Navigator1.GroupDragEnter
         If e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf) Or e.Data.GetDataPresent("PureComponents.Navigator.Node") Then
             If (e.KeyState And 32) = 32 And (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then
@@ -349,7 +357,7 @@ Partial Public Class RibbonForm
     Private Sub Navigator1_GroupDragDrop(ByVal e As System.Windows.Forms.DragEventArgs, ByVal oGroup As PureComponents.Navigator.Group) Handles Navigator1.GroupDragDrop
         If e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf) Then
             Dim droppedText As String = CStr(e.Data.GetData(DataFormats.Rtf))
-            If droppedText Is Nothing Then droppedText = New RichTextBox With {.Font = Me.ContentBox.Font, .Text = CStr(e.Data.GetData(DataFormats.Text))}.Rtf
+            If droppedText Is Nothing Then droppedText = Me.PlainTextAsRtf(CStr(e.Data.GetData(DataFormats.Text)))
             If e.Effect = DragDropEffects.Move And droppedText = Me.ContentBox.SelectedRtf Then
                 Me.ContentBox.SelectedText = ""
                 _contentChanged = True

@@ -173,8 +173,8 @@ Partial Public Class RibbonForm
             If (e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf)) Then
                 ' get the text to pass to the grandchild node
                 Dim _text As String = CType(e.Data.GetData(DataFormats.Rtf), String)
-                ' plain text (no rtf format) becomes rtf in the editor's font
-                If _text Is Nothing Then _text = New RichTextBox With {.Font = ContentBox.Font, .Text = CType(e.Data.GetData(DataFormats.Text), String)}.Rtf
+                ' plain text (no rtf format) becomes rtf
+                If _text Is Nothing Then _text = PlainTextAsRtf(CType(e.Data.GetData(DataFormats.Text), String))
                 ' if the text is the selected rtf and the drop is a move, remove it
                 If e.Effect = DragDropEffects.Move And _text = ContentBox.SelectedRtf Then
                     ' A dropped RTF equal to the current selection means the drag started in
@@ -589,7 +589,7 @@ Partial Public Class RibbonForm
             ' Any failure while opening drops that entry from the list and saves the list. A
             ' missing file has been reported already; any other failure is reported here.
             If Not TypeOf ex Is IO.FileNotFoundException Then
-                MessageBox.Show("The file you were trying to open is either corrupt or incompatible with this version of WriterPad.", "Could Not Open File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(Me, "The file you were trying to open is either corrupt or incompatible with this version of WriterPad.", "Could Not Open File", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             _mruManager.Remove(fileName)
             _mruManager.Save()
