@@ -22,7 +22,7 @@ Partial Public Class RibbonForm
     Private _applicationTitle As String = "WriterPad"
     Private _fileFilter As String = "WriterPad Project Files (*.wxp;*.xml)|*.wxp;*.xml|WriterPad Template Files (*.wxt;*.xml)|*.wxt;*.xml"
     Private _exportFilter As String = "RichText Files (*.rtf)|*.rtf|Text Files (*.txt)|*.txt"
-    Private _navTheme As NavigatorTheme = CType(0, NavigatorTheme)
+    Private _navTheme As NavigatorTheme = NavigatorTheme.Classic
     Private _navStyle As NavStyle = NavStyle.Default
     Friend WithEvents Navigator1 As New Navigator
     Friend WithEvents ContentBox As New RichTextBoxAdvanced
@@ -113,8 +113,8 @@ Partial Public Class RibbonForm
             ' disable the page tree view
             SplitContainer1.Enabled = False
             ' config the page layout buttons
-            RibbonButtonGroup2.LayoutType = CType(0, RibbonLayoutType)
-            RibbonButtonGroup5.LayoutType = CType(0, RibbonLayoutType)
+            RibbonButtonGroup2.LayoutType = RibbonLayoutType.Vertical
+            RibbonButtonGroup5.LayoutType = RibbonLayoutType.Vertical
         Catch ex As Exception
             Throw
         End Try
@@ -222,7 +222,7 @@ Partial Public Class RibbonForm
                         .Text = draggedNode.Text
                         .Nodes.AddRange(draggedNode.Nodes)
                         .ContextMenu = NodeMenu
-                        .ContextMenuSource = CType(2, ContextMenuSource)
+                        .ContextMenuSource = ContextMenuSource.Control
                     End With
                     ' set content to source node value
                     Dim nodeContent As String = GetNodeContent(draggedNode)

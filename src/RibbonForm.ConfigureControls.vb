@@ -134,25 +134,25 @@ Partial Public Class RibbonForm
                     Me.Navigator1.Style = style
 
                 Case NavStyle.SilverLight
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(97, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(97, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(97, 97, 97)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(229, Byte), Integer), CType(CType(229, Byte), Integer), CType(CType(229, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(229, 229, 229)
                     oGroupStyle.BackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.HoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer))
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(180, 180, 180)
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer))
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(180, 180, 180)
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(180, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(180, 180, 180)
                     oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Parent = Nothing
                     oGroupStyle.SelectedBackColor = System.Drawing.Color.White
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.White
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(207, Byte), Integer), CType(CType(207, Byte), Integer), CType(CType(207, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(162, Byte), Integer), CType(CType(162, Byte), Integer), CType(CType(162, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(207, 207, 207)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(162, 162, 162)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -162,25 +162,25 @@ Partial Public Class RibbonForm
                     Me.Navigator1.Style = style
 
                 Case NavStyle.SunsetLight
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(175, Byte), Integer), CType(CType(126, Byte), Integer), CType(CType(35, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(175, 126, 35)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(181, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(240, 219, 181)
                     oGroupStyle.BackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.HoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(97, Byte), Integer))
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(224, 180, 97)
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(97, Byte), Integer))
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(224, 180, 97)
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(97, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(224, 180, 97)
                     oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Parent = Nothing
                     oGroupStyle.SelectedBackColor = System.Drawing.Color.White
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.White
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(232, Byte), Integer), CType(CType(200, Byte), Integer), CType(CType(140, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(177, Byte), Integer), CType(CType(94, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(232, 200, 140)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(223, 177, 94)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -192,24 +192,24 @@ Partial Public Class RibbonForm
                 Case NavStyle.SunsetDark
                     style.BorderColor = System.Drawing.Color.DarkRed
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(99, Byte), Integer), CType(CType(1, Byte), Integer))
-                    oGroupStyle.BackFadeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(180, 99, 1)
+                    oGroupStyle.BackFadeColor = System.Drawing.Color.FromArgb(255, 192, 128)
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.ForeColor = System.Drawing.Color.NavajoWhite
-                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(208, Byte), Integer), CType(CType(162, Byte), Integer))
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(130, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-                    oGroupStyle.IconBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(122, Byte), Integer), CType(CType(0, Byte), Integer))
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(99, Byte), Integer), CType(CType(1, Byte), Integer))
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(185, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(0, Byte), Integer))
-                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(177, Byte), Integer), CType(CType(106, Byte), Integer))
+                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(255, 208, 162)
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(130, 0, 0)
+                    oGroupStyle.IconBackFadeColor = System.Drawing.Color.FromArgb(255, 122, 0)
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(180, 99, 1)
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(185, 97, 0)
+                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(255, 177, 106)
                     oGroupStyle.Parent = Nothing
-                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(97, Byte), Integer))
+                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(224, 180, 97)
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.NavajoWhite
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(99, Byte), Integer), CType(CType(1, Byte), Integer))
-                    oNodeStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(99, Byte), Integer), CType(CType(1, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(180, 99, 1)
+                    oNodeStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(255, 192, 128)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(180, 99, 1)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -219,25 +219,25 @@ Partial Public Class RibbonForm
                     Me.Navigator1.Style = style
 
                 Case NavStyle.WoodLight
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(137, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(92, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(137, 86, 92)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(228, Byte), Integer), CType(CType(214, Byte), Integer), CType(CType(215, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(228, 214, 215)
                     oGroupStyle.BackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.HoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(164, Byte), Integer), CType(CType(168, Byte), Integer))
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(198, 164, 168)
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(164, Byte), Integer), CType(CType(168, Byte), Integer))
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(198, 164, 168)
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(198, Byte), Integer), CType(CType(164, Byte), Integer), CType(CType(168, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(198, 164, 168)
                     oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Parent = Nothing
                     oGroupStyle.SelectedBackColor = System.Drawing.Color.White
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.White
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(208, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(187, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(182, Byte), Integer), CType(CType(146, Byte), Integer), CType(CType(149, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(208, 185, 187)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(182, 146, 149)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -247,27 +247,27 @@ Partial Public Class RibbonForm
                     Me.Navigator1.Style = style
 
                 Case NavStyle.WoodDark
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(119, Byte), Integer), CType(CType(85, Byte), Integer), CType(CType(85, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(119, 85, 85)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(149, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(106, Byte), Integer))
-                    oGroupStyle.BackFadeColor = System.Drawing.Color.FromArgb(CType(CType(185, Byte), Integer), CType(CType(157, Byte), Integer), CType(CType(157, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(149, 106, 106)
+                    oGroupStyle.BackFadeColor = System.Drawing.Color.FromArgb(185, 157, 157)
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
-                    oGroupStyle.ForeColor = System.Drawing.Color.FromArgb(CType(CType(235, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer))
-                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(208, Byte), Integer), CType(CType(189, Byte), Integer), CType(CType(189, Byte), Integer))
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(113, Byte), Integer), CType(CType(79, Byte), Integer), CType(CType(79, Byte), Integer))
-                    oGroupStyle.IconBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(169, Byte), Integer), CType(CType(131, Byte), Integer), CType(CType(131, Byte), Integer))
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(149, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(106, Byte), Integer))
-                    oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(185, Byte), Integer), CType(CType(157, Byte), Integer), CType(CType(157, Byte), Integer))
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(149, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(106, Byte), Integer))
-                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(185, Byte), Integer), CType(CType(157, Byte), Integer), CType(CType(157, Byte), Integer))
+                    oGroupStyle.ForeColor = System.Drawing.Color.FromArgb(235, 226, 226)
+                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(208, 189, 189)
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(113, 79, 79)
+                    oGroupStyle.IconBackFadeColor = System.Drawing.Color.FromArgb(169, 131, 131)
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(149, 106, 106)
+                    oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.FromArgb(185, 157, 157)
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(149, 106, 106)
+                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(185, 157, 157)
                     oGroupStyle.Parent = Nothing
-                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(190, Byte), Integer), CType(CType(163, Byte), Integer), CType(CType(163, Byte), Integer))
-                    oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(234, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(225, Byte), Integer))
+                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(190, 163, 163)
+                    oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(234, 225, 225)
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(149, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(106, Byte), Integer))
-                    oNodeStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(185, Byte), Integer), CType(CType(157, Byte), Integer), CType(CType(157, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(149, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(106, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(149, 106, 106)
+                    oNodeStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(185, 157, 157)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(149, 106, 106)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -308,25 +308,25 @@ Partial Public Class RibbonForm
                     Me.Navigator1.Style = style
 
                 Case NavStyle.Ocean
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(65, Byte), Integer), CType(CType(131, Byte), Integer), CType(CType(111, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(65, 131, 111)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(193, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(216, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(193, 225, 216)
                     oGroupStyle.BackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.HoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(137, Byte), Integer), CType(CType(197, Byte), Integer), CType(CType(179, Byte), Integer))
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(137, 197, 179)
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(137, Byte), Integer), CType(CType(197, Byte), Integer), CType(CType(179, Byte), Integer))
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(137, 197, 179)
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(137, Byte), Integer), CType(CType(197, Byte), Integer), CType(CType(179, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(137, 197, 179)
                     oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Parent = Nothing
                     oGroupStyle.SelectedBackColor = System.Drawing.Color.White
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.White
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(164, Byte), Integer), CType(CType(210, Byte), Integer), CType(CType(198, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(107, Byte), Integer), CType(CType(182, Byte), Integer), CType(CType(159, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(164, 210, 198)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(107, 182, 159)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -337,25 +337,25 @@ Partial Public Class RibbonForm
 
 
                 Case NavStyle.ForestLight
-                    style.BorderColor = System.Drawing.Color.FromArgb(CType(CType(94, Byte), Integer), CType(CType(138, Byte), Integer), CType(CType(72, Byte), Integer))
+                    style.BorderColor = System.Drawing.Color.FromArgb(94, 138, 72)
 
-                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(190, Byte), Integer), CType(CType(227, Byte), Integer), CType(CType(185, Byte), Integer))
+                    oGroupStyle.BackColor = System.Drawing.Color.FromArgb(190, 227, 185)
                     oGroupStyle.BackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
                     oGroupStyle.HoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(CType(CType(139, Byte), Integer), CType(CType(184, Byte), Integer), CType(CType(118, Byte), Integer))
+                    oGroupStyle.IconBackColor = System.Drawing.Color.FromArgb(139, 184, 118)
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(CType(CType(139, Byte), Integer), CType(CType(184, Byte), Integer), CType(CType(118, Byte), Integer))
+                    oGroupStyle.IconHoverBackColor = System.Drawing.Color.FromArgb(139, 184, 118)
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.White
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(139, Byte), Integer), CType(CType(184, Byte), Integer), CType(CType(118, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(139, 184, 118)
                     oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.White
                     oGroupStyle.Parent = Nothing
                     oGroupStyle.SelectedBackColor = System.Drawing.Color.White
                     oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.White
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
-                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(167, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(159, Byte), Integer))
-                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(CType(CType(113, Byte), Integer), CType(CType(193, Byte), Integer), CType(CType(98, Byte), Integer))
+                    oNodeStyle.SelectedBackColor = System.Drawing.Color.FromArgb(167, 217, 159)
+                    oNodeStyle.SelectedBorderColor = System.Drawing.Color.FromArgb(113, 193, 98)
 
                     oTreeStyle.NodeStyle = oNodeStyle
                     oTreeStyle.Parent = Nothing
@@ -370,17 +370,17 @@ Partial Public Class RibbonForm
                     oGroupStyle.BackColor = System.Drawing.Color.ForestGreen
                     oGroupStyle.BackFadeColor = System.Drawing.Color.LightGreen
                     oGroupStyle.Font = New Font("Microsoft Sans Serif", 10.25!, FontStyle.Bold)
-                    oGroupStyle.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+                    oGroupStyle.ForeColor = System.Drawing.Color.FromArgb(192, 255, 192)
+                    oGroupStyle.HoverBackFadeColor = System.Drawing.Color.FromArgb(192, 255, 192)
                     oGroupStyle.IconBackColor = System.Drawing.Color.DarkGreen
                     oGroupStyle.IconBackFadeColor = System.Drawing.Color.DarkSeaGreen
                     oGroupStyle.IconHoverBackColor = System.Drawing.Color.ForestGreen
                     oGroupStyle.IconHoverBackFadeColor = System.Drawing.Color.LightGreen
-                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(139, Byte), Integer), CType(CType(184, Byte), Integer), CType(CType(118, Byte), Integer))
-                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+                    oGroupStyle.IconSelectedBackColor = System.Drawing.Color.FromArgb(139, 184, 118)
+                    oGroupStyle.IconSelectedBackFadeColor = System.Drawing.Color.FromArgb(192, 255, 192)
                     oGroupStyle.Parent = Nothing
-                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(CType(CType(155, Byte), Integer), CType(CType(207, Byte), Integer), CType(CType(152, Byte), Integer))
-                    oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(240, Byte), Integer), CType(CType(221, Byte), Integer))
+                    oGroupStyle.SelectedBackColor = System.Drawing.Color.FromArgb(155, 207, 152)
+                    oGroupStyle.SelectedBackFadeColor = System.Drawing.Color.FromArgb(223, 240, 221)
 
                     oNodeStyle.Font = New Font("Microsoft Sans Serif", 8.25!)
                     oNodeStyle.SelectedBackColor = System.Drawing.Color.ForestGreen

@@ -79,7 +79,7 @@ Partial Public Class RibbonForm
                 If Not _navTheme = dialog.NavTheme Then
                     ' Navigator theme and padding are updated only when the chosen theme differs
                     ' from the current one.
-                    _navTheme = CType(dialog.NavTheme, PureComponents.Navigator.NavigatorTheme)
+                    _navTheme = dialog.NavTheme
                     Navigator1.Theme = _navTheme
 
                     Navigator1.Refresh()
