@@ -167,9 +167,7 @@ Public Class GroupData
 #Region " Private Methods"
     Private Function GetNodes() As List(Of NodeData)
         Dim nodes As List(Of NodeData)
-        Dim myNode As NodeData
         Dim myNodeView As DataRowView
-        Dim cmpByIndex As System.Comparison(Of NodeData)
 
         Try
             nodes = New List(Of NodeData)
@@ -177,13 +175,11 @@ Public Class GroupData
             ' CurrentRows leaves out deleted rows.
             Dim myDataView As DataView = New DataView(_ProjectData.NodeDataTable, "GroupId = " & GroupId & "", "", DataViewRowState.CurrentRows)
             For Each myNodeView In myDataView
-                myNode = New NodeData(_ProjectData, CInt(myNodeView.Item("NodeId")))
-                nodes.Add(myNode)
+                nodes.Add(New NodeData(_ProjectData, CInt(myNodeView.Item("NodeId"))))
             Next myNodeView
 
-            cmpByIndex = AddressOf CompareByIndex
             ' List.Sort is unstable, so nodes with equal Index may come back in any order.
-            nodes.Sort(cmpByIndex)
+            nodes.Sort(AddressOf CompareByIndex)
 
             Return nodes
         Catch ex As Exception

@@ -197,8 +197,7 @@ Public Class NodeData
             ' deleted rows. Each child gets a new wrapper over its existing row.
             Dim dvNodes As DataView = New DataView(_ProjectData.NodeDataTable, "GroupId = " & GroupId & " And parentId = " & NodeId, "", DataViewRowState.CurrentRows)
             For Each dvRow As DataRowView In dvNodes
-                Dim node As New NodeData(_ProjectData, CInt(dvRow("NodeId")))
-                rtnNodes.Add(node)
+                rtnNodes.Add(New NodeData(_ProjectData, CInt(dvRow("NodeId"))))
             Next
             ' Ascending by Index. A child with a null Index reads as -1, so indexes 2, null, 0
             ' sort as -1, 0, 2. The sort is not stable, so children with equal Index may come back

@@ -623,13 +623,11 @@ Public Class ProjectData ' compileable
         Try
 
             Dim groupDatas As New List(Of GroupData)
-            Dim groupData As GroupData
 
             ' Rows come in table order. The sort below sets the display order.
             For Each row As DataRow In GroupDataTable.Rows
 
-                groupData = New GroupData(Me, CType(row("GroupId"), Integer))
-                groupDatas.Add(groupData)
+                groupDatas.Add(New GroupData(Me, CType(row("GroupId"), Integer)))
 
             Next
 

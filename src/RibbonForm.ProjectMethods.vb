@@ -30,8 +30,7 @@ Partial Public Class RibbonForm
 
     Private Sub SetDefaultUnitFont()
         ' 12-point Times New Roman is the default body font.
-        Dim newFont As New Font(New FontFamily("Times New Roman"), 12, FontStyle.Regular, GraphicsUnit.Point)
-        ContentBox.Font = newFont
+        ContentBox.Font = New Font(New FontFamily("Times New Roman"), 12, FontStyle.Regular, GraphicsUnit.Point)
     End Sub
 
     Private Sub SetStatusBarProjectInfo()
@@ -40,14 +39,12 @@ Partial Public Class RibbonForm
 
     Private Function GetWordCount() As Integer
         'Count the number of words
-        Dim intWordCount As Integer
         ' IgnoreCase has no effect on \w. Each call builds the regex again.
         Dim rex As New System.Text.RegularExpressions.Regex("\b(\w+?)\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase Or System.Text.RegularExpressions.RegexOptions.Compiled)
         ' Apostrophes are removed first so contractions count once. For example, "don't stop"
         ' becomes "dont stop" and gives 2 matches; left in, it would give 3 ("don", "t", "stop").
         ' Digits and underscores count as word characters.
-        intWordCount = rex.Matches(ContentBox.Text.Replace("'", "")).Count
-        Return intWordCount
+        Return rex.Matches(ContentBox.Text.Replace("'", "")).Count
     End Function
 
     Private Shared Function GetUserName() As String
@@ -55,8 +52,7 @@ Partial Public Class RibbonForm
             ' This expects the DOMAIN\name form, where DOMAIN\name yields name. A name with no
             ' backslash leaves parts with a single element.
             Dim parts() As String = Split(My.User.Name, "\")
-            Dim username As String = parts(1)
-            Return username
+            Return parts(1)
         Else
             Return My.User.Name
         End If

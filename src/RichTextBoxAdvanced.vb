@@ -101,19 +101,17 @@ Public Class RichTextBoxAdvanced
     End Sub
 
     Public Sub ChangeStyle(ByVal style As FontStyle)
-        Dim multiselect As Boolean = True
         If SelectionLength > 1 AndAlso SelectionFont Is Nothing Then
             Dim oRTB As New RichTextBox
             Dim tempStart As Integer = Me.SelectionStart
             Dim tempLength As Integer = Me.SelectionLength
-            Dim tempEnd As Integer = tempLength
             ' The selection is edited in a scratch control and pasted back as a single RTF
             ' replacement.
             oRTB.Rtf = Me.SelectedRtf
             ' Each character is toggled on its own so it keeps its other style bits. Because this
             ' uses Xor, applying a style the character already has removes it.
-            For i As Integer = 0 To tempEnd - 1
-                oRTB.Select(0 + i, 1)
+            For i As Integer = 0 To tempLength - 1
+                oRTB.Select(i, 1)
                 oRTB.SelectionFont = New Font(oRTB.SelectionFont, oRTB.SelectionFont.Style Xor style)
             Next
             oRTB.Select(0, oRTB.TextLength)
@@ -134,8 +132,7 @@ Public Class RichTextBoxAdvanced
             Me.Select(Me.SelectionStart - 1, 2)
             ' Swaps the character before the caret with the one after it. For example, "abc" with
             ' the caret at 2 becomes "acb", and the caret ends at 3.
-            Dim text As String = Me.SelectedText.Substring(1, 1) + Me.SelectedText.Substring(0, 1)
-            Me.SelectedText = text
+            Me.SelectedText = Me.SelectedText.Substring(1, 1) + Me.SelectedText.Substring(0, 1)
         End If
     End Sub
 
@@ -159,8 +156,7 @@ Public Class RichTextBoxAdvanced
             sb.Append(RTF_HEADER)
             sb.Append("{\fonttbl{\f0\fnil\fcharset0 " & Me.SelectionFont.Name & ";}}")
             sb.Append(GetDocumentArea(text, Me.SelectionFont))
-            Dim newRtf As String = sb.ToString
-            Me.InsertRtf(newRtf)
+            Me.InsertRtf(sb.ToString)
         Catch ex As Exception
             Throw
         End Try
@@ -168,7 +164,6 @@ Public Class RichTextBoxAdvanced
 
     Private Shared Function GetDocumentArea(ByVal text As String, ByVal font As Font) As String
         Dim sb As New System.Text.StringBuilder
-        Dim rtn As String
 
         Try
             sb.Append(RTF_DOC_PRE)
@@ -205,8 +200,7 @@ Public Class RichTextBoxAdvanced
                 sb.Append("\strike0")
             End If
             sb.Append("}")
-            rtn = sb.ToString
-            Return rtn
+            Return sb.ToString
         Catch ex As Exception
             Throw
         End Try
@@ -272,8 +266,7 @@ Public Class RichTextBoxAdvanced
     ''' </summary>
     Private Sub RichTextBoxAdvanced_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyClass.KeyDown
         Try
-            Dim pressedKey As Keys = e.KeyCode
-            Select Case pressedKey ' combine the key with the Control state
+            Select Case e.KeyCode ' combine the key with the Control state
                 ' e.Control is a Boolean. And-ing it with a key code keeps the code when True and
                 ' gives Keys.None when False, so each case matches only when Ctrl is held with
                 ' that letter.
