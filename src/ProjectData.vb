@@ -19,7 +19,7 @@ Imports System.Data.DataTable
 ''' by two relations. The document-level properties all read and write the table's single row at
 ''' index 0, so that row must exist before any of them is used.
 ''' </summary>
-Public Class ProjectData ' compileable
+Public Class ProjectData
     Implements IDisposable
 
 #Region " Class Level Variables "
@@ -236,7 +236,7 @@ Public Class ProjectData ' compileable
 
 #Region " Constructors "
 
-    Public Sub New() ' compileable
+    Public Sub New()
 
         MyBase.new()
 
@@ -252,7 +252,7 @@ Public Class ProjectData ' compileable
 
     End Sub
 
-    Public Sub New(ByVal filepath As String) ' compileable
+    Public Sub New(ByVal filepath As String)
 
         MyBase.new()
 
@@ -346,7 +346,7 @@ Public Class ProjectData ' compileable
 
 #Region " Methods "
 
-    Private Sub BuildNewDocumentDataSet() ' compileable
+    Private Sub BuildNewDocumentDataSet()
 
         BuildNewDocumentDataSet("")
 
@@ -538,7 +538,7 @@ Public Class ProjectData ' compileable
 
     End Sub
 
-    Public Sub SaveFile(ByVal filepath As String) ' compileable
+    Public Sub SaveFile(ByVal filepath As String)
 
         Try
 

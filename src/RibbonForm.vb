@@ -6,7 +6,6 @@ Imports System.Runtime.InteropServices  'Import InteropServices
 Imports System.Threading     'Import threading
 Imports System.Timers     'Import timers
 Imports PureComponents.Navigator    'Import PureComponents.Navigator
-Imports System.Deployment.Application
 Imports PureComponents.ActionSet.Items 'Import Ribbon Menu Items
 Imports PureComponents.ActionSet.RibbonUI
 
