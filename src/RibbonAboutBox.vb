@@ -8,14 +8,14 @@ Public NotInheritable Class RibbonAboutBox
         Width = 500
         Height = 408
         ' Set the title of the form.
-        Dim ApplicationTitle As String
+        Dim applicationTitle As String
         ' An empty assembly Title falls back to the assembly name without its extension.
         If My.Application.Info.Title <> "" Then
-            ApplicationTitle = My.Application.Info.Title
+            applicationTitle = My.Application.Info.Title
         Else
-            ApplicationTitle = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
+            applicationTitle = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
         End If
-        Text = String.Format("About {0}", ApplicationTitle)
+        Text = String.Format("About {0}", applicationTitle)
         ' Initialize all of the text displayed on the About Box.
         LabelProductName.Text = My.Application.Info.ProductName
         LabelVersion.Text = String.Format("Version {0}", My.Application.Info.Version.ToString)

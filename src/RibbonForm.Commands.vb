@@ -33,7 +33,7 @@ Partial Public Class RibbonForm
 
 #End Region
 
-#Region " Spell Checking "
+#Region " Find and Replace "
     ''' <summary>
     ''' Holds the last search string. When it is non-empty, Replace starts by selecting its next
     ''' match.
@@ -172,11 +172,11 @@ Partial Public Class RibbonForm
             ' and AddNode builds the child under the drop target.
             If (e.Data.GetDataPresent(DataFormats.Text) Or e.Data.GetDataPresent(DataFormats.Rtf)) Then
                 ' get the text to pass to the grandchild node
-                Dim _text As String = CType(e.Data.GetData(DataFormats.Rtf), String)
+                Dim droppedText As String = CType(e.Data.GetData(DataFormats.Rtf), String)
                 ' plain text (no rtf format) becomes rtf
-                If _text Is Nothing Then _text = PlainTextAsRtf(CType(e.Data.GetData(DataFormats.Text), String))
+                If droppedText Is Nothing Then droppedText = PlainTextAsRtf(CType(e.Data.GetData(DataFormats.Text), String))
                 ' if the text is the selected rtf and the drop is a move, remove it
-                If e.Effect = DragDropEffects.Move And _text = ContentBox.SelectedRtf Then
+                If e.Effect = DragDropEffects.Move And droppedText = ContentBox.SelectedRtf Then
                     ' A dropped RTF equal to the current selection means the drag started in
                     ' ContentBox, so on a move the selection is removed (the clipboard is left
                     ' alone) instead of duplicated, and both change flags record the edit.
@@ -189,7 +189,7 @@ Partial Public Class RibbonForm
                 ' select the node we dropped the content on
                 oNode.Select()
                 ' add a grandchild node with the dropped content
-                AddNode("New Child Node", _text, True)
+                AddNode("New Child Node", droppedText, True)
                 ' set flag to indicate drag drop was handled by the code
                 _dragDropHandled = True
             ElseIf (e.Data.GetDataPresent("PureComponents.Navigator.Node")) Then
@@ -212,11 +212,11 @@ Partial Public Class RibbonForm
                     SaveNode(Navigator1.SelectedNode)
                     _nodeChanged = True
                     ' create a new node in at the copy location
-                    Dim CopyNode As Node = New Node(oNode)
+                    Dim copyNode As Node = New Node(oNode)
                     ' get the dragged node (source)
                     Dim draggedNode As Node = e.Data.GetData("PureComponents.Navigator.Node")
                     ' copy the dragged node's text and child nodes
-                    With CopyNode
+                    With copyNode
                         ' The copy takes the source's label, its child nodes and the same node
                         ' context menu used by other pages.
                         .Text = draggedNode.Text
@@ -227,8 +227,8 @@ Partial Public Class RibbonForm
                     ' set content to source node value
                     Dim nodeContent As String = GetNodeContent(draggedNode)
                     ' select the new node
-                    CopyNode.Select()
-                    ' The source content is read before CopyNode is selected, then put into the
+                    copyNode.Select()
+                    ' The source content is read before copyNode is selected, then put into the
                     ' content box, which now shows the new page.
                     ContentBox.Rtf = nodeContent
                 End If
@@ -607,7 +607,7 @@ Partial Public Class RibbonForm
 
 #Region " Home Tab "
 
-#Region " Clipboard Groupr "
+#Region " Clipboard Group "
 
     Private Sub CutRibbonButtonGroupItem_Click(ByVal sender As Object, _
     ByVal e As System.EventArgs) Handles CutRibbonButtonGroupItem.Click

@@ -660,10 +660,10 @@ Partial Public Class RibbonForm
     ''' </summary>
     Private Sub ResetPaste()
         Try
-            Dim formatPresent As Boolean = Clipboard.GetDataObject.GetDataPresent(DataFormats.Text)
+            Dim textPresent As Boolean = Clipboard.GetDataObject.GetDataPresent(DataFormats.Text)
             Dim rtfPresent As Boolean = Clipboard.GetDataObject.GetDataPresent(DataFormats.Rtf)
             ' Both formats are always queried, because Or does not short-circuit.
-            Me.PasteRibbonButton.Enabled = (formatPresent = True Or rtfPresent = True)
+            Me.PasteRibbonButton.Enabled = (textPresent = True Or rtfPresent = True)
         Catch ex As Exception
             ' Any clipboard error is rethrown to the caller, and the button keeps its previous
             ' state.

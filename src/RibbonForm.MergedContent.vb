@@ -223,17 +223,17 @@ Partial Public Class RibbonForm
 
     Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
         'This is necessary to ensure that multi-page documents print
-        Me.checkPrint = 0
+        Me._printFrom = 0
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim rtb As RichTextBoxAdvanced
         rtb = Me.GetAllContentBoxed(_includeHeaders)
-        ' The merged box is rebuilt for every page, so checkPrint only lands on the right
+        ' The merged box is rebuilt for every page, so _printFrom only lands on the right
         ' character if the merged text comes out the same each time.
-        Me.checkPrint = rtb.Print(Me.checkPrint, rtb.TextLength, e)
+        Me._printFrom = rtb.Print(Me._printFrom, rtb.TextLength, e)
         ' Check for more pages
-        If Me.checkPrint < rtb.TextLength Then
+        If Me._printFrom < rtb.TextLength Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
@@ -243,15 +243,15 @@ Partial Public Class RibbonForm
 
     Private Sub PrintGroup1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintGroup1.BeginPrint
         'This is necessary to ensure that multi-page documents print
-        Me.checkPrint = 0
+        Me._printFrom = 0
     End Sub
 
     Private Sub PrintGroup1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintGroup1.PrintPage
         Dim rtb As RichTextBoxAdvanced
         rtb = Me.GetGroupContentBoxed(_clickedGroup, _includeHeaders)
-        Me.checkPrint = rtb.Print(Me.checkPrint, rtb.TextLength, e)
+        Me._printFrom = rtb.Print(Me._printFrom, rtb.TextLength, e)
         ' Check for more pages
-        If Me.checkPrint < rtb.TextLength Then
+        If Me._printFrom < rtb.TextLength Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
@@ -261,15 +261,15 @@ Partial Public Class RibbonForm
 
     Private Sub PrintNode1_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintNode1.BeginPrint
         'This is necessary to ensure that multi-page documents print
-        Me.checkPrint = 0
+        Me._printFrom = 0
     End Sub
 
     Private Sub PrintNode1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintNode1.PrintPage
         Dim rtb As RichTextBoxAdvanced
         rtb = Me.GetNodeContentBoxed(Me.Navigator1.SelectedNode, _includeHeaders)
-        Me.checkPrint = rtb.Print(Me.checkPrint, rtb.TextLength, e)
+        Me._printFrom = rtb.Print(Me._printFrom, rtb.TextLength, e)
         ' Check for more pages
-        If Me.checkPrint < rtb.TextLength Then
+        If Me._printFrom < rtb.TextLength Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False

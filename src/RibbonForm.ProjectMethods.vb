@@ -110,7 +110,7 @@ Partial Public Class RibbonForm
 
     Private Sub LoadProjectData(ByVal action As FileAction, Optional ByVal openFile As String = "")
         Try
-            Dim isFromRecent As Boolean = False
+            Dim clearContent As Boolean = False
 
             'If there is a current project open, prompt the user to save it if it has changed
             If _appChanged Then
@@ -123,7 +123,7 @@ Partial Public Class RibbonForm
                         If _appChanged Then Return
                     Case DialogResult.No
                         'Do not save
-                        isFromRecent = True
+                        clearContent = True
                     Case Else
                         Return
                 End Select
@@ -163,7 +163,7 @@ Partial Public Class RibbonForm
                                     Return
                             End Select
 
-                            isFromRecent = True
+                            clearContent = True
 
                         End With
 
@@ -195,7 +195,7 @@ Partial Public Class RibbonForm
                                     Return
                             End Select
 
-                            isFromRecent = True
+                            clearContent = True
 
                         End With
 
@@ -210,7 +210,7 @@ Partial Public Class RibbonForm
             Else
 
                 'Add the opened file to the recent files, and load it
-                isFromRecent = True
+                clearContent = True
 
                 _mruManager.Add(openFile)
                 _mruManager.Save()
@@ -224,7 +224,7 @@ Partial Public Class RibbonForm
 
             ' For None, ContentBox is cleared only when the user answered No above; a new project
             ' always starts with an empty ContentBox.
-            If isFromRecent OrElse action = FileAction.New Then
+            If clearContent OrElse action = FileAction.New Then
                 ContentBox.Clear()
             End If
 

@@ -45,9 +45,9 @@ Partial Public Class RibbonForm
     Private _selectedNode As PureComponents.Navigator.Node
     Private _mruManager As MRUManager
     ''' <summary>
-    ''' checkPrint starts at 0.
+    ''' The first character of the next page to print; each print starts it at 0.
     ''' </summary>
-    Private checkPrint As Integer
+    Private _printFrom As Integer
 
 #End Region
 

@@ -44,7 +44,7 @@ Public Class RichTextBoxAdvanced
     ''' Page bounds arrive in hundredths of an inch, and EM_FORMATRANGE wants twips (1440 per inch),
     ''' so each value is scaled by 14.4. A margin of 100 becomes 1440 twips.
     ''' </summary>
-    Private Const AnInch As Double = 14.4
+    Private Const TwipsPerHundredthInch As Double = 14.4
 
 #End Region
 
@@ -219,15 +219,15 @@ Public Class RichTextBoxAdvanced
         Dim rc, rcPage As RECT
 
         'Calculate area to render and print
-        rc.Top = CType(e.MarginBounds.Top * AnInch, Integer)
-        rc.Bottom = CType(e.MarginBounds.Bottom * AnInch, Integer)
-        rc.Left = CType(e.MarginBounds.Left * AnInch, Integer)
-        rc.Right = CType(e.MarginBounds.Right * AnInch, Integer)
+        rc.Top = CType(e.MarginBounds.Top * TwipsPerHundredthInch, Integer)
+        rc.Bottom = CType(e.MarginBounds.Bottom * TwipsPerHundredthInch, Integer)
+        rc.Left = CType(e.MarginBounds.Left * TwipsPerHundredthInch, Integer)
+        rc.Right = CType(e.MarginBounds.Right * TwipsPerHundredthInch, Integer)
 
-        rcPage.Top = CType(e.PageBounds.Top * AnInch, Integer)
-        rcPage.Bottom = CType(e.PageBounds.Bottom * AnInch, Integer)
-        rcPage.Left = CType(e.PageBounds.Left * AnInch, Integer)
-        rcPage.Right = CType(e.PageBounds.Right * AnInch, Integer)
+        rcPage.Top = CType(e.PageBounds.Top * TwipsPerHundredthInch, Integer)
+        rcPage.Bottom = CType(e.PageBounds.Bottom * TwipsPerHundredthInch, Integer)
+        rcPage.Left = CType(e.PageBounds.Left * TwipsPerHundredthInch, Integer)
+        rcPage.Right = CType(e.PageBounds.Right * TwipsPerHundredthInch, Integer)
 
         Dim hdc As IntPtr = e.Graphics.GetHdc
 
