@@ -18,12 +18,6 @@ Imports System.Drawing
 Partial Public Class RibbonForm
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-#Region " Private Class Variables"
-
-#End Region
 #Region " Private Methods: Configure Controls "
 
     ''' <summary>
