@@ -36,8 +36,6 @@ Public Class ProjectData
     Private _FileName As String
     Private _FilePath As String
 
-    Private _HasChanges As Boolean
-
 #End Region
 
 #Region " Properties "
@@ -608,7 +606,6 @@ Public Class ProjectData
 
             _FileName = ""
             _FilePath = ""
-            _HasChanges = False
 
         Catch ex As Exception
 
